@@ -1,0 +1,66 @@
+Partial Public Class FrmStatus
+    Inherits System.Windows.Forms.Form
+
+    Friend WithEvents PlnBordaFundo As System.Windows.Forms.Panel
+    Friend WithEvents PicIcone As System.Windows.Forms.PictureBox
+    Friend WithEvents LblConnectionSpeed As System.Windows.Forms.Label
+    Friend WithEvents LblPacketLoss As System.Windows.Forms.Label
+    Friend WithEvents LblLatencyNow As System.Windows.Forms.Label
+    Friend WithEvents LblConnectionSpeedDescricao As System.Windows.Forms.Label
+    Friend WithEvents LblPacketLossDescricao As System.Windows.Forms.Label
+    Friend WithEvents LblConnectionStatus As System.Windows.Forms.Label
+    Friend WithEvents LblLatencyNowDescricao As System.Windows.Forms.Label
+    Friend WithEvents LblConnectionStatusDescricao As System.Windows.Forms.Label
+    Friend WithEvents LblTitulo As System.Windows.Forms.Label
+    Friend WithEvents LblTimeRest As System.Windows.Forms.Label
+    Friend WithEvents LblTimeRestDescricao As System.Windows.Forms.Label
+    Friend WithEvents PicConnectionSpeed As System.Windows.Forms.PictureBox
+    Friend WithEvents PicPacketLoss As System.Windows.Forms.PictureBox
+    Friend WithEvents PicLatencyNow As System.Windows.Forms.PictureBox
+    Friend WithEvents PicConnectionStatus As System.Windows.Forms.PictureBox
+    Friend WithEvents PicLatencyAVG As System.Windows.Forms.PictureBox
+    Friend WithEvents LblLatencyAVG As System.Windows.Forms.Label
+    Friend WithEvents LblLatencyAVGDescricao As System.Windows.Forms.Label
+    Friend WithEvents IconeRelogio As System.Windows.Forms.NotifyIcon
+    Friend WithEvents MnuIconeRelogio As System.Windows.Forms.ContextMenu
+    Friend WithEvents MenuItem2 As System.Windows.Forms.MenuItem
+    Friend WithEvents MnuFecharAplicacao As System.Windows.Forms.MenuItem
+    Friend WithEvents MnuAbrirDetalhes As System.Windows.Forms.MenuItem
+    Friend WithEvents TmrAtualizador As System.Windows.Forms.Timer
+    Friend WithEvents LblSpeedTest As System.Windows.Forms.Label
+    Friend WithEvents PicSpeedTest As System.Windows.Forms.PictureBox
+    Friend WithEvents PicPauseTest As System.Windows.Forms.PictureBox
+    Friend WithEvents PicResetTest As System.Windows.Forms.PictureBox
+    Friend WithEvents PicLogHistory As System.Windows.Forms.PictureBox
+    Friend WithEvents PicInformation As System.Windows.Forms.PictureBox
+    Friend WithEvents ToolTipImagens As System.Windows.Forms.ToolTip
+    Friend WithEvents MniInstalacaoDriverImpressoraVirtual As System.Windows.Forms.MenuItem
+    Friend WithEvents PlnTitleBar As System.Windows.Forms.Panel
+    Friend WithEvents PnlHero As System.Windows.Forms.Panel
+    Friend WithEvents PbStatus As System.Windows.Forms.PictureBox
+    Friend WithEvents LblSubtitulo As System.Windows.Forms.Label
+    Friend WithEvents PnlLinhas As System.Windows.Forms.Panel
+    Friend WithEvents LblVelRot As System.Windows.Forms.Label
+    Friend WithEvents LblRespRot As System.Windows.Forms.Label
+    Friend WithEvents LblEstabRot As System.Windows.Forms.Label
+    Friend WithEvents LblVelPalavra As System.Windows.Forms.Label
+    Friend WithEvents LblRespPalavra As System.Windows.Forms.Label
+    Friend WithEvents LblEstabPalavra As System.Windows.Forms.Label
+    Friend WithEvents LblVelNum As System.Windows.Forms.Label
+    Friend WithEvents LblRespNum As System.Windows.Forms.Label
+    Friend WithEvents LblEstabNum As System.Windows.Forms.Label
+    Friend WithEvents PbVelBolinha As System.Windows.Forms.PictureBox
+    Friend WithEvents PbRespBolinha As System.Windows.Forms.PictureBox
+    Friend WithEvents PbEstabBolinha As System.Windows.Forms.PictureBox
+    Friend WithEvents PnlFooter As System.Windows.Forms.Panel
+    Friend WithEvents LblTempo As System.Windows.Forms.Label
+    Friend WithEvents PlnSepVel As System.Windows.Forms.Panel
+    Friend WithEvents PlnSepEstab As System.Windows.Forms.Panel
+    Friend WithEvents PlnSepMedia As System.Windows.Forms.Panel
+    Friend WithEvents PbMediaBolinha As System.Windows.Forms.PictureBox
+    Friend WithEvents LblMediaNum As System.Windows.Forms.Label
+    Friend WithEvents LblMediaPalavra As System.Windows.Forms.Label
+    Friend WithEvents LblMediaRot As System.Windows.Forms.Label
+    Friend WithEvents PnlDadosOcultos As System.Windows.Forms.Panel
+
+End Class

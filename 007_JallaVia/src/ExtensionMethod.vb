@@ -1,0 +1,8 @@
+Imports System.ServiceModel
+
+Module ExtensionMethod
+    Public Sub Configurar(Of T As Class)(wcf As ClientBase(Of T))
+
+    End Sub
+
+End Module
