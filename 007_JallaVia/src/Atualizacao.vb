@@ -532,7 +532,7 @@ Public Class Atualizacao
         Dim VCaminhoDoPlugin As String = Path.GetDirectoryName(System.Reflection.Assembly.GetExecutingAssembly().Location)
         Dim VCaminhoDoArquivoAtualizacao As String = Path.Combine(VCaminhoDoPlugin, VNomeArquivoAtualizacao)
 
-        Diagnostics.Process.Start(VCaminhoDoArquivoAtualizacao)
+        System.Diagnostics.Process.Start(VCaminhoDoArquivoAtualizacao)
 
     End Sub
 

@@ -75,8 +75,8 @@ Public Class ClasseFunctions
 #End Region
 
 #Region "Métodos de PGravaConfiguracao"
-    Private Function FRetornaArquivoConfiguracao() As XmlDocument
-        Dim VCaminhoArquivo As String = Path.Combine(VDiretorioLocal, ARQUIVO_CONFIGURACAO)
+    Friend Function FRetornaArquivoConfiguracao(Optional ByVal diretorio As String = Nothing) As XmlDocument
+        Dim VCaminhoArquivo As String = Path.Combine(If(diretorio, VDiretorioLocal), ARQUIVO_CONFIGURACAO)
         Dim VRetorno As New XmlDocument
         If File.Exists(VCaminhoArquivo) Then
             VRetorno.Load(VCaminhoArquivo)
@@ -87,13 +87,13 @@ Public Class ClasseFunctions
         Return VRetorno
     End Function
 
-    Private Sub PGravaArquivo(ByVal documento As XmlDocument)
-        Dim VCaminhoArquivo As String = Path.Combine(VDiretorioLocal, ARQUIVO_CONFIGURACAO)
+    Private Sub PGravaArquivo(ByVal documento As XmlDocument, Optional ByVal diretorio As String = Nothing)
+        Dim VCaminhoArquivo As String = Path.Combine(If(diretorio, VDiretorioLocal), ARQUIVO_CONFIGURACAO)
 
         documento.Save(VCaminhoArquivo)
     End Sub
-    Private Sub PGravaConfiguracao(Of T)(ByVal tag As String, ByVal conteudo As T)
-        Dim document As XmlDocument = FRetornaArquivoConfiguracao()
+    Friend Sub PGravaConfiguracao(Of T)(ByVal tag As String, ByVal conteudo As T, Optional ByVal diretorio As String = Nothing)
+        Dim document As XmlDocument = FRetornaArquivoConfiguracao(diretorio)
         If document.GetElementsByTagName("config").Count = 0 Then
             document.AppendChild(document.CreateElement("config"))
         End If
@@ -103,11 +103,11 @@ Public Class ClasseFunctions
         End If
         config.Item(tag).InnerText = conteudo.ToString()
         config = Nothing
-        PGravaArquivo(document)
+        PGravaArquivo(document, diretorio)
     End Sub
 
-    Private Function FRetornaConfiguracao(Of T)(ByVal tag As String) As T
-        Dim document As XmlDocument = FRetornaArquivoConfiguracao()
+    Friend Function FRetornaConfiguracao(Of T)(ByVal tag As String, Optional ByVal diretorio As String = Nothing) As T
+        Dim document As XmlDocument = FRetornaArquivoConfiguracao(diretorio)
         If document.GetElementsByTagName("config").Count > 0 Then
             Dim config As XmlElement = document("config")
             If config.Item(tag) IsNot Nothing Then

@@ -277,6 +277,354 @@ Namespace ASP_AtualizacaoService
     End Class
     
     <System.Diagnostics.DebuggerStepThroughAttribute(),  _
+     System.CodeDom.Compiler.GeneratedCodeAttribute("System.Runtime.Serialization", "4.0.0.0"),  _
+     System.Runtime.Serialization.DataContractAttribute(Name:="Tab_MeldeVik_Servidor_De_Atualizacao_Controle", [Namespace]:="http://schemas.datacontract.org/2004/07/MeldeVikWCF"),  _
+     System.SerializableAttribute()>  _
+    Partial Public Class Tab_MeldeVik_Servidor_De_Atualizacao_Controle
+        Inherits Object
+        Implements System.Runtime.Serialization.IExtensibleDataObject, System.ComponentModel.INotifyPropertyChanged
+        
+        <System.NonSerializedAttribute()>  _
+        Private extensionDataField As System.Runtime.Serialization.ExtensionDataObject
+        
+        <System.Runtime.Serialization.OptionalFieldAttribute()>  _
+        Private SAC_ATUALIZACAO_BAIXADA_NAO_INSTALADAField As Boolean
+        
+        <System.Runtime.Serialization.OptionalFieldAttribute()>  _
+        Private SAC_CODIGOField As Integer
+        
+        <System.Runtime.Serialization.OptionalFieldAttribute()>  _
+        Private SAC_DATA_ATUALIZACAO_INSTALADAField As System.Nullable(Of System.DateTimeOffset)
+        
+        <System.Runtime.Serialization.OptionalFieldAttribute()>  _
+        Private SAC_DATA_ATUAL_MAQUINA_CLIENTEField As System.DateTimeOffset
+        
+        <System.Runtime.Serialization.OptionalFieldAttribute()>  _
+        Private SAC_DATA_ULTIMO_ACESSOField As Date
+        
+        <System.Runtime.Serialization.OptionalFieldAttribute()>  _
+        Private SAC_DATA_ULTIMO_ACESSO_TZField As System.DateTimeOffset
+        
+        <System.Runtime.Serialization.OptionalFieldAttribute()>  _
+        Private SAC_DATA_ULTIMO_DOWNLOAD_ATUField As Date
+        
+        <System.Runtime.Serialization.OptionalFieldAttribute()>  _
+        Private SAC_DATA_ULTIMO_DOWNLOAD_ATUALIZACAO_TZField As System.DateTimeOffset
+        
+        <System.Runtime.Serialization.OptionalFieldAttribute()>  _
+        Private SAC_MAC_ADDRESSField As String
+        
+        <System.Runtime.Serialization.OptionalFieldAttribute()>  _
+        Private SAC_NOME_COMPUTADORField As String
+        
+        <System.Runtime.Serialization.OptionalFieldAttribute()>  _
+        Private SAC_PERMITE_ATUALIZACAOField As Boolean
+        
+        <System.Runtime.Serialization.OptionalFieldAttribute()>  _
+        Private SAC_SISTEMA_OPERACIONALField As String
+        
+        <System.Runtime.Serialization.OptionalFieldAttribute()>  _
+        Private SAC_VERSAO_ATUALField As String
+        
+        <System.Runtime.Serialization.OptionalFieldAttribute()>  _
+        Private SAC_VERSAO_PLUGIN_EM_PASTA_UPDATEField As String
+        
+        <System.Runtime.Serialization.OptionalFieldAttribute()>  _
+        Private SAC_VERSAO_VIRTUAL_PRINTER_INSTALADAField As String
+        
+        Public Property ExtensionData() As System.Runtime.Serialization.ExtensionDataObject Implements System.Runtime.Serialization.IExtensibleDataObject.ExtensionData
+            Get
+                Return Me.extensionDataField
+            End Get
+            Set
+                Me.extensionDataField = value
+            End Set
+        End Property
+        
+        <System.Runtime.Serialization.DataMemberAttribute()>  _
+        Public Property SAC_ATUALIZACAO_BAIXADA_NAO_INSTALADA() As Boolean
+            Get
+                Return Me.SAC_ATUALIZACAO_BAIXADA_NAO_INSTALADAField
+            End Get
+            Set
+                If (Me.SAC_ATUALIZACAO_BAIXADA_NAO_INSTALADAField.Equals(value) <> true) Then
+                    Me.SAC_ATUALIZACAO_BAIXADA_NAO_INSTALADAField = value
+                    Me.RaisePropertyChanged("SAC_ATUALIZACAO_BAIXADA_NAO_INSTALADA")
+                End If
+            End Set
+        End Property
+        
+        <System.Runtime.Serialization.DataMemberAttribute()>  _
+        Public Property SAC_CODIGO() As Integer
+            Get
+                Return Me.SAC_CODIGOField
+            End Get
+            Set
+                If (Me.SAC_CODIGOField.Equals(value) <> true) Then
+                    Me.SAC_CODIGOField = value
+                    Me.RaisePropertyChanged("SAC_CODIGO")
+                End If
+            End Set
+        End Property
+        
+        <System.Runtime.Serialization.DataMemberAttribute()>  _
+        Public Property SAC_DATA_ATUALIZACAO_INSTALADA() As System.Nullable(Of System.DateTimeOffset)
+            Get
+                Return Me.SAC_DATA_ATUALIZACAO_INSTALADAField
+            End Get
+            Set
+                If (Me.SAC_DATA_ATUALIZACAO_INSTALADAField.Equals(value) <> true) Then
+                    Me.SAC_DATA_ATUALIZACAO_INSTALADAField = value
+                    Me.RaisePropertyChanged("SAC_DATA_ATUALIZACAO_INSTALADA")
+                End If
+            End Set
+        End Property
+        
+        <System.Runtime.Serialization.DataMemberAttribute()>  _
+        Public Property SAC_DATA_ATUAL_MAQUINA_CLIENTE() As System.DateTimeOffset
+            Get
+                Return Me.SAC_DATA_ATUAL_MAQUINA_CLIENTEField
+            End Get
+            Set
+                If (Me.SAC_DATA_ATUAL_MAQUINA_CLIENTEField.Equals(value) <> true) Then
+                    Me.SAC_DATA_ATUAL_MAQUINA_CLIENTEField = value
+                    Me.RaisePropertyChanged("SAC_DATA_ATUAL_MAQUINA_CLIENTE")
+                End If
+            End Set
+        End Property
+        
+        <System.Runtime.Serialization.DataMemberAttribute()>  _
+        Public Property SAC_DATA_ULTIMO_ACESSO() As Date
+            Get
+                Return Me.SAC_DATA_ULTIMO_ACESSOField
+            End Get
+            Set
+                If (Me.SAC_DATA_ULTIMO_ACESSOField.Equals(value) <> true) Then
+                    Me.SAC_DATA_ULTIMO_ACESSOField = value
+                    Me.RaisePropertyChanged("SAC_DATA_ULTIMO_ACESSO")
+                End If
+            End Set
+        End Property
+        
+        <System.Runtime.Serialization.DataMemberAttribute()>  _
+        Public Property SAC_DATA_ULTIMO_ACESSO_TZ() As System.DateTimeOffset
+            Get
+                Return Me.SAC_DATA_ULTIMO_ACESSO_TZField
+            End Get
+            Set
+                If (Me.SAC_DATA_ULTIMO_ACESSO_TZField.Equals(value) <> true) Then
+                    Me.SAC_DATA_ULTIMO_ACESSO_TZField = value
+                    Me.RaisePropertyChanged("SAC_DATA_ULTIMO_ACESSO_TZ")
+                End If
+            End Set
+        End Property
+        
+        <System.Runtime.Serialization.DataMemberAttribute()>  _
+        Public Property SAC_DATA_ULTIMO_DOWNLOAD_ATU() As Date
+            Get
+                Return Me.SAC_DATA_ULTIMO_DOWNLOAD_ATUField
+            End Get
+            Set
+                If (Me.SAC_DATA_ULTIMO_DOWNLOAD_ATUField.Equals(value) <> true) Then
+                    Me.SAC_DATA_ULTIMO_DOWNLOAD_ATUField = value
+                    Me.RaisePropertyChanged("SAC_DATA_ULTIMO_DOWNLOAD_ATU")
+                End If
+            End Set
+        End Property
+        
+        <System.Runtime.Serialization.DataMemberAttribute()>  _
+        Public Property SAC_DATA_ULTIMO_DOWNLOAD_ATUALIZACAO_TZ() As System.DateTimeOffset
+            Get
+                Return Me.SAC_DATA_ULTIMO_DOWNLOAD_ATUALIZACAO_TZField
+            End Get
+            Set
+                If (Me.SAC_DATA_ULTIMO_DOWNLOAD_ATUALIZACAO_TZField.Equals(value) <> true) Then
+                    Me.SAC_DATA_ULTIMO_DOWNLOAD_ATUALIZACAO_TZField = value
+                    Me.RaisePropertyChanged("SAC_DATA_ULTIMO_DOWNLOAD_ATUALIZACAO_TZ")
+                End If
+            End Set
+        End Property
+        
+        <System.Runtime.Serialization.DataMemberAttribute()>  _
+        Public Property SAC_MAC_ADDRESS() As String
+            Get
+                Return Me.SAC_MAC_ADDRESSField
+            End Get
+            Set
+                If (Object.ReferenceEquals(Me.SAC_MAC_ADDRESSField, value) <> true) Then
+                    Me.SAC_MAC_ADDRESSField = value
+                    Me.RaisePropertyChanged("SAC_MAC_ADDRESS")
+                End If
+            End Set
+        End Property
+        
+        <System.Runtime.Serialization.DataMemberAttribute()>  _
+        Public Property SAC_NOME_COMPUTADOR() As String
+            Get
+                Return Me.SAC_NOME_COMPUTADORField
+            End Get
+            Set
+                If (Object.ReferenceEquals(Me.SAC_NOME_COMPUTADORField, value) <> true) Then
+                    Me.SAC_NOME_COMPUTADORField = value
+                    Me.RaisePropertyChanged("SAC_NOME_COMPUTADOR")
+                End If
+            End Set
+        End Property
+        
+        <System.Runtime.Serialization.DataMemberAttribute()>  _
+        Public Property SAC_PERMITE_ATUALIZACAO() As Boolean
+            Get
+                Return Me.SAC_PERMITE_ATUALIZACAOField
+            End Get
+            Set
+                If (Me.SAC_PERMITE_ATUALIZACAOField.Equals(value) <> true) Then
+                    Me.SAC_PERMITE_ATUALIZACAOField = value
+                    Me.RaisePropertyChanged("SAC_PERMITE_ATUALIZACAO")
+                End If
+            End Set
+        End Property
+        
+        <System.Runtime.Serialization.DataMemberAttribute()>  _
+        Public Property SAC_SISTEMA_OPERACIONAL() As String
+            Get
+                Return Me.SAC_SISTEMA_OPERACIONALField
+            End Get
+            Set
+                If (Object.ReferenceEquals(Me.SAC_SISTEMA_OPERACIONALField, value) <> true) Then
+                    Me.SAC_SISTEMA_OPERACIONALField = value
+                    Me.RaisePropertyChanged("SAC_SISTEMA_OPERACIONAL")
+                End If
+            End Set
+        End Property
+        
+        <System.Runtime.Serialization.DataMemberAttribute()>  _
+        Public Property SAC_VERSAO_ATUAL() As String
+            Get
+                Return Me.SAC_VERSAO_ATUALField
+            End Get
+            Set
+                If (Object.ReferenceEquals(Me.SAC_VERSAO_ATUALField, value) <> true) Then
+                    Me.SAC_VERSAO_ATUALField = value
+                    Me.RaisePropertyChanged("SAC_VERSAO_ATUAL")
+                End If
+            End Set
+        End Property
+        
+        <System.Runtime.Serialization.DataMemberAttribute()>  _
+        Public Property SAC_VERSAO_PLUGIN_EM_PASTA_UPDATE() As String
+            Get
+                Return Me.SAC_VERSAO_PLUGIN_EM_PASTA_UPDATEField
+            End Get
+            Set
+                If (Object.ReferenceEquals(Me.SAC_VERSAO_PLUGIN_EM_PASTA_UPDATEField, value) <> true) Then
+                    Me.SAC_VERSAO_PLUGIN_EM_PASTA_UPDATEField = value
+                    Me.RaisePropertyChanged("SAC_VERSAO_PLUGIN_EM_PASTA_UPDATE")
+                End If
+            End Set
+        End Property
+        
+        <System.Runtime.Serialization.DataMemberAttribute()>  _
+        Public Property SAC_VERSAO_VIRTUAL_PRINTER_INSTALADA() As String
+            Get
+                Return Me.SAC_VERSAO_VIRTUAL_PRINTER_INSTALADAField
+            End Get
+            Set
+                If (Object.ReferenceEquals(Me.SAC_VERSAO_VIRTUAL_PRINTER_INSTALADAField, value) <> true) Then
+                    Me.SAC_VERSAO_VIRTUAL_PRINTER_INSTALADAField = value
+                    Me.RaisePropertyChanged("SAC_VERSAO_VIRTUAL_PRINTER_INSTALADA")
+                End If
+            End Set
+        End Property
+        
+        Public Event PropertyChanged As System.ComponentModel.PropertyChangedEventHandler Implements System.ComponentModel.INotifyPropertyChanged.PropertyChanged
+        
+        Protected Sub RaisePropertyChanged(ByVal propertyName As String)
+            Dim propertyChanged As System.ComponentModel.PropertyChangedEventHandler = Me.PropertyChangedEvent
+            If (Not (propertyChanged) Is Nothing) Then
+                propertyChanged(Me, New System.ComponentModel.PropertyChangedEventArgs(propertyName))
+            End If
+        End Sub
+    End Class
+    
+    <System.Diagnostics.DebuggerStepThroughAttribute(),  _
+     System.CodeDom.Compiler.GeneratedCodeAttribute("System.Runtime.Serialization", "4.0.0.0"),  _
+     System.Runtime.Serialization.DataContractAttribute(Name:="ValueTupleOfbooleanTab_MeldeVik_Servidor_De_AtualizacaoArrayOfTab_MeldeVik_Servidor_De_Atualizacao_ArquivosVP3A4KCL", [Namespace]:="http://schemas.datacontract.org/2004/07/System"),  _
+     System.SerializableAttribute()>  _
+    Partial Public Class ValueTupleOfbooleanTab_MeldeVik_Servidor_De_AtualizacaoArrayOfTab_MeldeVik_Servidor_De_Atualizacao_ArquivosVP3A4KCL
+        Inherits Object
+        Implements System.Runtime.Serialization.IExtensibleDataObject, System.ComponentModel.INotifyPropertyChanged
+        
+        <System.NonSerializedAttribute()>  _
+        Private extensionDataField As System.Runtime.Serialization.ExtensionDataObject
+        
+        <System.Runtime.Serialization.OptionalFieldAttribute()>  _
+        Private Item1Field As Boolean
+        
+        <System.Runtime.Serialization.OptionalFieldAttribute()>  _
+        Private Item2Field As JallaVia.ASP_AtualizacaoService.Tab_MeldeVik_Servidor_De_Atualizacao
+        
+        <System.Runtime.Serialization.OptionalFieldAttribute()>  _
+        Private Item3Field As JallaVia.ASP_AtualizacaoService.Tab_MeldeVik_Servidor_De_Atualizacao_Arquivos()
+        
+        Public Property ExtensionData() As System.Runtime.Serialization.ExtensionDataObject Implements System.Runtime.Serialization.IExtensibleDataObject.ExtensionData
+            Get
+                Return Me.extensionDataField
+            End Get
+            Set
+                Me.extensionDataField = value
+            End Set
+        End Property
+        
+        <System.Runtime.Serialization.DataMemberAttribute(IsRequired:=true)>  _
+        Public Property Item1() As Boolean
+            Get
+                Return Me.Item1Field
+            End Get
+            Set
+                If (Me.Item1Field.Equals(value) <> true) Then
+                    Me.Item1Field = value
+                    Me.RaisePropertyChanged("Item1")
+                End If
+            End Set
+        End Property
+        
+        <System.Runtime.Serialization.DataMemberAttribute(IsRequired:=true)>  _
+        Public Property Item2() As JallaVia.ASP_AtualizacaoService.Tab_MeldeVik_Servidor_De_Atualizacao
+            Get
+                Return Me.Item2Field
+            End Get
+            Set
+                If (Object.ReferenceEquals(Me.Item2Field, value) <> true) Then
+                    Me.Item2Field = value
+                    Me.RaisePropertyChanged("Item2")
+                End If
+            End Set
+        End Property
+        
+        <System.Runtime.Serialization.DataMemberAttribute(IsRequired:=true)>  _
+        Public Property Item3() As JallaVia.ASP_AtualizacaoService.Tab_MeldeVik_Servidor_De_Atualizacao_Arquivos()
+            Get
+                Return Me.Item3Field
+            End Get
+            Set
+                If (Object.ReferenceEquals(Me.Item3Field, value) <> true) Then
+                    Me.Item3Field = value
+                    Me.RaisePropertyChanged("Item3")
+                End If
+            End Set
+        End Property
+        
+        Public Event PropertyChanged As System.ComponentModel.PropertyChangedEventHandler Implements System.ComponentModel.INotifyPropertyChanged.PropertyChanged
+        
+        Protected Sub RaisePropertyChanged(ByVal propertyName As String)
+            Dim propertyChanged As System.ComponentModel.PropertyChangedEventHandler = Me.PropertyChangedEvent
+            If (Not (propertyChanged) Is Nothing) Then
+                propertyChanged(Me, New System.ComponentModel.PropertyChangedEventArgs(propertyName))
+            End If
+        End Sub
+    End Class
+    
+    <System.Diagnostics.DebuggerStepThroughAttribute(),  _
      System.CodeDom.Compiler.GeneratedCodeAttribute("System.ServiceModel", "4.0.0.0")>  _
     Partial Public Class AtualizacaoServiceClient
         Inherits System.ServiceModel.ClientBase(Of JallaVia.ASP_AtualizacaoService.IAtualizacaoService)
