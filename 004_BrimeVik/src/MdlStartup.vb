@@ -1,7 +1,7 @@
 Imports JallaVia
 Imports Microsoft.Win32
 
-Friend Module MdlStartup
+Public Module MdlStartup
 
   Public Const VNomeValorRun As String = "BrimeVik"
 
@@ -24,7 +24,7 @@ Friend Module MdlStartup
     End If
   End Sub
 
-  Private Sub PGravaEntradaRunSeNecessario()
+  Public Sub PGravaEntradaRunSeNecessario()
     ' If the Run key is missing, nothing is created or written.
     Using VChave As RegistryKey = Registry.CurrentUser.OpenSubKey(VCaminhoChaveRun, True)
       If (VChave Is Nothing) Then
@@ -32,7 +32,7 @@ Friend Module MdlStartup
       End If
 
       ' The path is quoted so that one with spaces still runs as a single command.
-      Dim VValorRun As String = """" & Application.ExecutablePath & """"
+      Dim VValorRun As String = """" & GetType(MdlStartup).Assembly.Location & """"
       Dim VValorAtual As String = TryCast(VChave.GetValue(VNomeValorRun), String)
 
       ' Writes only when the value differs, ignoring case, to avoid a registry write on every
@@ -43,7 +43,7 @@ Friend Module MdlStartup
     End Using
   End Sub
 
-  Private Sub PRemoveEntradaRun()
+  Public Sub PRemoveEntradaRun()
     Using VChave As RegistryKey = Registry.CurrentUser.OpenSubKey(VCaminhoChaveRun, True)
       If (VChave Is Nothing) Then
         Exit Sub

@@ -377,7 +377,7 @@ Public Function FVerificaAcessoAdminstrador() As Boolean
         Return (VRetornoRegistro = "1")
     End Function
 
-    Private Function FRetornaRegistroDoWindows(TipoRegistro As RegistryKey, VEnderecoChave As String, VNomeChave As String) As Object
+    Public Function FRetornaRegistroDoWindows(TipoRegistro As RegistryKey, VEnderecoChave As String, VNomeChave As String) As Object
         Dim VRegKeySkyDistribuicao As RegistryKey = Nothing
         Dim VValorChave As Object = Nothing
 
@@ -417,7 +417,7 @@ Public Function FVerificaAcessoAdminstrador() As Boolean
         Return VValorChave
     End Function
 
-    Private Function FSetaRegistroDoWindowsPeloEnderecoCompleto(VEscopoRegistro As EscopoRegistro, VEnderecoChave As String, VNomeChave As String, VValorChave As Object, Optional VChave64x As Boolean = False, Optional VTipoRegistro As RegistryValueKind = RegistryValueKind.String) As Boolean
+    Public Function FSetaRegistroDoWindowsPeloEnderecoCompleto(VEscopoRegistro As EscopoRegistro, VEnderecoChave As String, VNomeChave As String, VValorChave As Object, Optional VChave64x As Boolean = False, Optional VTipoRegistro As RegistryValueKind = RegistryValueKind.String) As Boolean
 
         If VChave64x Then
             If Me.FRealizaArmazenaRegistroViaAplicacaoLocal_64x(VEscopoRegistro, VEnderecoChave, VNomeChave, VValorChave, VTipoRegistro) Then

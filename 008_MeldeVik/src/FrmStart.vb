@@ -164,11 +164,11 @@ Public Class FrmStart
     End Sub
 
     Private Sub PCarregaConfiguracoesDeLingua()
-        If Mid(Globalization.CultureInfo.CurrentCulture.Name.ToUpper, 1, 2) = "PT" Then
+        If Mid(System.Globalization.CultureInfo.CurrentCulture.Name.ToUpper, 1, 2) = "PT" Then
             VLinguaSistemaOperacional = "PT"
-        ElseIf Mid(Globalization.CultureInfo.CurrentCulture.Name.ToUpper, 1, 2) = "EN" Then
+        ElseIf Mid(System.Globalization.CultureInfo.CurrentCulture.Name.ToUpper, 1, 2) = "EN" Then
             VLinguaSistemaOperacional = "EN"
-        ElseIf Mid(Globalization.CultureInfo.CurrentCulture.Name.ToUpper, 1, 2) = "ES" Then
+        ElseIf Mid(System.Globalization.CultureInfo.CurrentCulture.Name.ToUpper, 1, 2) = "ES" Then
             VLinguaSistemaOperacional = "ES"
         Else
             VLinguaSistemaOperacional = "EN"

@@ -105,11 +105,11 @@ Public Class FrmVerificarAtualizacoes
             Exit Sub
         End If
         Select Case resultado
-            Case Atualizacao.TipoResultadoAtualizacaoServidor.SemAtualizacao
+            Case Atualizacao.TipoResultadoAtualizacaoServidor.SemAtualizacacao
                 PMostraPainel(TipoPainel.VersaoAtual)
             ' Only this result goes on to the local install. Any result other than SemAtualizacao
             ' shows the error panel.
-            Case Atualizacao.TipoResultadoAtualizacaoServidor.AtualizadoParcialmente
+            Case Atualizacao.TipoResultadoAtualizacaoServidor.AtualizadoSucesso
                 PRealizaAtualizacaoLocal()
             Case Else
                 PMostraPainel(TipoPainel.ErroAtualizacao)
