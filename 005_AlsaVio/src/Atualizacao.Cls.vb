@@ -69,7 +69,7 @@ Class Atualizacao
 
     Private ReadOnly Property DiretorioUpdate As String
         Get
-            Return Path.Combine(DiretorioLocal, "Update")
+            Return Path.Combine(DiretorioLocal, "update")
         End Get
     End Property
 
