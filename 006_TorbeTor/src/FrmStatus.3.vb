@@ -517,7 +517,7 @@ Partial Public Class FrmStatus
 
                     ' Zero latencies are excluded from the average, so recorded losses do not pull
                     ' it down.
-                    _latenciaMedia = retornoPings.Where(Function(x) x.Item2 > 0).Average(Function(x) x.Item2)
+                    _latenciaMedia = retornoPings.Where(Function(x) x.Item2 > 0).Select(Function(x) x.Item2).DefaultIfEmpty().Average()
                 Else
                     ' A failure is recorded only once some ping has ever succeeded, so losses
                     ' before the first success never count toward packet loss or the connected

@@ -625,6 +625,8 @@ Partial Public Class FrmStatus
     End Sub
 
     Private Sub FrmStatus_Load(sender As Object, e As EventArgs) Handles MyBase.Load
+        ' Mono raises Load again while ShowInTaskbar recreates the handle inside this Load; the log exists by then.
+        If Log IsNot Nothing Then Exit Sub
 
         Cursor.Current = Cursors.WaitCursor
 
