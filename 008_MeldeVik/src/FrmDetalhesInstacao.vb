@@ -361,7 +361,7 @@ Public Class FrmDetalhesInstacao
     ''' Dispose closes and releases the form directly, so this instance cannot be shown again.
     ''' </summary>
     Private Sub BtnFechar_Click(sender As Object, e As EventArgs) Handles BtnFechar.Click
-        Me.Dispose()
+        Me.Close()
     End Sub
 
 #End Region
