@@ -1,5 +1,6 @@
 ' Stand-in for the Windows service control manager (System.ServiceProcess.ServiceController), which
-' Mono does not implement. Only the members the suite calls. The installed services and their state
+' Mono does not implement; built as System.ServiceProcess.Substituto.dll, referenced by JallaVia and
+' AlsaVio in place of the framework assembly. Only the members the suite calls. The installed services and their state
 ' are kept in a plain text file, one service a line, "Name=Running" or "Name=Stopped":
 ' $SERVICOS_ARQUIVO if set, else servicos.txt in the running program's folder (no file: no services).
 ' Stop and Start write the new state to the file and record the call in $STANDIN_LOG.
