@@ -51,7 +51,7 @@ Module MdlFunctions
 
 
             'Caso seja definido o nome da impressora. Envia o nome ($ ComandoImpressao) + Nome Imp. Entre Chr(34)
-            System.Diagnostics.Process.Start(Chr(34) & Application.StartupPath & "\ts\SumatraPDF.exe" & Chr(34), Chr(34) & VEnderecoArquivoPDF & Chr(34) & " " & VComandoImpresao)
+            System.Diagnostics.Process.Start(Application.StartupPath & "\ts\SumatraPDF.exe", Chr(34) & VEnderecoArquivoPDF & Chr(34) & " " & VComandoImpresao)
             ObjControleLogs.PArmazenaLogTabulado("Printer", "INFO", "Arquivo PDF foi enviado com sucesso diretamente para a impressora padrão via SumatraPDF. Endereço: " & Chr(34) & Application.StartupPath & "\ts\SumatraPDF.exe" & Chr(34), Chr(34) & VEnderecoArquivoPDF & Chr(34) & " | IMPRESSORA PADRÃO: " & NomeImpressora)
         Catch ex As Exception
             ObjControleLogs.PArmazenaLogTabulado("Printer", "ERRO", "Ocorreu um erro na tentativa de abertura do arquivo PDF através do Sumatra PDF. - ERRO:" & ex.Message, "")
@@ -98,8 +98,8 @@ Module MdlFunctions
             End While
 
 
-            ' Both paths are quoted so spaces in them do not split the arguments.
-            System.Diagnostics.Process.Start(Chr(34) & Application.StartupPath & "\ts\SumatraPDF.exe" & Chr(34), Chr(34) & VEnderecoArquivoPDF & Chr(34))
+            ' The PDF path is quoted so spaces in it do not split the arguments.
+            System.Diagnostics.Process.Start(Application.StartupPath & "\ts\SumatraPDF.exe", Chr(34) & VEnderecoArquivoPDF & Chr(34))
             ObjControleLogs.PArmazenaLogTabulado("Printer", "INFO", "Arquivo PDF foi aberto com sucesso através do SumatraPDF. Endereço: " & Chr(34) & Application.StartupPath & "\ts\SumatraPDF.exe" & Chr(34), Chr(34) & VEnderecoArquivoPDF & Chr(34))
         Catch ex As Exception
             ObjControleLogs.PArmazenaLogTabulado("Printer", "ERRO", "Ocorreu um erro na tentativa de abertura do arquivo PDF através do Sumatra PDF. - ERRO:" & ex.Message, "")
