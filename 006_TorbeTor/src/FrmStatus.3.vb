@@ -361,6 +361,11 @@ Partial Public Class FrmStatus
     End Sub
 
     Private Sub FecharAplicacao()
+        ' The monitor thread calls this too; under Mono the tray icon can only be removed on the UI thread.
+        If Me.InvokeRequired Then
+            Me.Invoke(Sub() FecharAplicacao())
+            Return
+        End If
         ' Closing continues even if disabling the timer throws.
         Try
             TmrAtualizador.Enabled = False
