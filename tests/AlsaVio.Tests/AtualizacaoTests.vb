@@ -8,6 +8,7 @@ Imports Xunit
 ''' update in update\, the service control manager stand-in's servicos.txt and MeldeVik.config.
 ''' </summary>
 Public Class AtualizacaoTests
+    Implements IDisposable
     Private ReadOnly VPasta As String = Directory.CreateDirectory(Path.Combine(Path.GetTempPath(), "alsavio-" & Guid.NewGuid().ToString("N"), "update")).Parent.FullName
 
     Public Sub New()
@@ -21,6 +22,10 @@ Public Class AtualizacaoTests
         File.WriteAllText(Path.Combine(VPasta, "servicos.txt"), "TalneNoServicePlugin=Running")
         File.WriteAllText(Path.Combine(VPasta, "update", "DraleTo.exe"), "novo")
         File.WriteAllText(Path.Combine(VPasta, "update", "Componente.dll"), "novo")
+    End Sub
+
+    Public Sub Dispose() Implements IDisposable.Dispose
+        Directory.Delete(VPasta, True)
     End Sub
 
     Private Function FExecutaAlsaVio() As XElement
