@@ -144,6 +144,7 @@ Public Class FrmDirectConnection
 
         BtnConectar.Enabled = False
 
+        VEnderecoConexaoRDP = TxtEndereco.Text
         Call PRealizaRegistroConfiabilidadeConexaoRDP()
         ' This must run after PRealizaRegistroConfiabilidadeConexaoRDP, because the thread reads
         ' VProcedimentoDeRegistroConfiabilidadeRealizadoComSucesso once, when it starts.
@@ -187,8 +188,7 @@ Public Class FrmDirectConnection
             End With
 
             ' Always written, even unchecked, which replaces any saved details with empty fields.
-            ' File.WriteAllText does not create the folder; if it is missing, the exception is
-            ' swallowed and nothing is saved.
+            Directory.CreateDirectory(Path.GetDirectoryName(_arquivoConexao))
             File.WriteAllText(_arquivoConexao, New Web.Script.Serialization.JavaScriptSerializer().Serialize(conexao))
         Catch ex As Exception
 
@@ -755,6 +755,8 @@ Public Class FrmDirectConnection
         Try
             Using frm As New FrmStart(TipoChamadaInterna.DirectConnect)
                 frm.ShowDialog()
+                ' Its Close button hides it; under Mono a modal dialog ended by hiding leaves this form disabled.
+                Enabled = True
             End Using
         Catch ex As Exception
             Dim tituloJanela As String = VNomePlugin

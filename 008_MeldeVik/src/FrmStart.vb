@@ -379,8 +379,7 @@ Public Class FrmStart
             PIniciaThreadInicializacao()
             If VParametrosInicializacao = "" Then
                 FVerificaPluginInstaladoCorretamente()
-                FVerificaConexaoRemotaDireta()
-                If IsNothing(VFormProblemasInstalacao) Then
+                If Not FVerificaConexaoRemotaDireta() And IsNothing(VFormProblemasInstalacao) Then
                     Me.ShowInTaskbar = True
                     Me.Opacity = 1
                     Me.Show()
@@ -424,7 +423,8 @@ Public Class FrmStart
 
         VFormFrmDirectConnection = New FrmDirectConnection
         VFormFrmDirectConnection.Show()
-        PDeixaTelaFrmStartInvisivelDirectConnect()
+        'Depois do Load: o formulário principal é exibido quando o Load termina, o que desfaria o Visible = False
+        BeginInvoke(New MethodInvoker(AddressOf PDeixaTelaFrmStartInvisivelDirectConnect))
         Return True
     End Function
 
