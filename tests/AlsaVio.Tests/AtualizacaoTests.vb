@@ -9,7 +9,14 @@ Imports Xunit
 ''' </summary>
 Public Class AtualizacaoTests
     Implements IDisposable
+
     Private ReadOnly VPasta As String = Directory.CreateDirectory(Path.Combine(Path.GetTempPath(), "alsavio-" & Guid.NewGuid().ToString("N"), "update")).Parent.FullName
+
+    ''' <summary>
+    ''' AlsaVio stops the suite's processes by name; under Mono that step fails when any process of the
+    ''' machine ends while their names are read, so where allowed AlsaVio runs in a process namespace of its own.
+    ''' </summary>
+    Private Shared ReadOnly VNamespaceProprio As Boolean = FExecuta("unshare", "-pf --mount-proc true", Nothing) = 0
 
     Public Sub New()
         Dim VBin = Path.GetDirectoryName(GetType(AtualizacaoTests).Assembly.Location)
@@ -28,12 +35,23 @@ Public Class AtualizacaoTests
         Directory.Delete(VPasta, True)
     End Sub
 
-    Private Function FExecutaAlsaVio() As XElement
-        Dim VInfo As New ProcessStartInfo("mono", """" & Path.Combine(VPasta, "AlsaVio.exe") & """") With {.UseShellExecute = False, .WorkingDirectory = VPasta}
+    Private Shared Function FExecuta(VPrograma As String, VArgumentos As String, VDiretorio As String) As Integer
+        Dim VInfo As New ProcessStartInfo(VPrograma, VArgumentos) With {.UseShellExecute = False, .WorkingDirectory = If(VDiretorio, "")}
         VInfo.EnvironmentVariables.Remove("SERVICOS_ARQUIVO")
-        Using VProcesso = Process.Start(VInfo)
-            If Not VProcesso.WaitForExit(60000) Then VProcesso.Kill() : Assert.True(False, "AlsaVio did not finish")
-        End Using
+        Try
+            Using VProcesso = Process.Start(VInfo)
+                If Not VProcesso.WaitForExit(60000) Then VProcesso.Kill() : Return -1
+                Return VProcesso.ExitCode
+            End Using
+        Catch ex As ComponentModel.Win32Exception
+            Return -1
+        End Try
+    End Function
+
+    Private Function FExecutaAlsaVio() As XElement
+        Dim VAlsaVio = "mono """ & Path.Combine(VPasta, "AlsaVio.exe") & """"
+        If VNamespaceProprio Then VAlsaVio = "unshare -pf --mount-proc " & VAlsaVio
+        Assert.Equal(0, FExecuta(VAlsaVio.Split(" "c)(0), VAlsaVio.Substring(VAlsaVio.IndexOf(" "c) + 1), VPasta))
         Return XDocument.Load(Path.Combine(VPasta, "MeldeVik.config")).Root
     End Function
 
@@ -59,7 +77,7 @@ Public Class AtualizacaoTests
         ' whatever was replaced before it comes back from Backup\.
         File.WriteAllText(Path.Combine(VPasta, "Componente.dll"), "antigo")
         File.WriteAllText(Path.Combine(VPasta, "update", "Quebrado.dll"), "novo")
-        Process.Start("ln", "-s /nao/existe/Quebrado.dll """ & Path.Combine(VPasta, "Quebrado.dll") & """").WaitForExit()
+        FExecuta("ln", "-s /nao/existe/Quebrado.dll """ & Path.Combine(VPasta, "Quebrado.dll") & """", Nothing)
 
         Dim VConfig = FExecutaAlsaVio()
 
