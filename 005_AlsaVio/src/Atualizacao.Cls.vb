@@ -731,12 +731,13 @@ Finalizar:
     End Function
 
     ''' <summary>
-    ''' The name is matched exactly, without ".exe". Having no matching process counts as success.
+    ''' The name is matched without ".exe", case ignored (GetProcessesByName, which skips a process that ends
+    ''' while the names are read). Having no matching process counts as success.
     ''' Kill returns without waiting for the process to exit.
     ''' </summary>
     Private Function EncerrarProcesso(nomeProcesso As String) As Boolean
 
-        Dim p() As Process = Process.GetProcesses().Where(Function(x) x.ProcessName = nomeProcesso).ToArray()
+        Dim p() As Process = Process.GetProcessesByName(nomeProcesso)
 
         If p Is Nothing OrElse p.Length = 0 Then Return True
 

@@ -225,7 +225,7 @@ Public Function FVerificaAcessoAdminstrador() As Boolean
    End Function
     Public Function FEncerraProcesso(nomeProcesso As String) As Boolean
         Dim processesOfOneone() As Process = Nothing
-        processesOfOneone = Process.GetProcesses().Where(Function(x) x.ProcessName = nomeProcesso).ToArray()
+        processesOfOneone = Process.GetProcessesByName(nomeProcesso)
         If processesOfOneone Is Nothing OrElse processesOfOneone.Length = 0 Then
             Return True
         End If

@@ -163,6 +163,7 @@ Public Class FrmVerificarAtualizacoes
         If ObjAtualizacao.FPRealizaProcedimentoAtualizacaoLocal(True) Then
             Application.Exit()
             Me.Close()
+            Process.GetCurrentProcess.Kill()
         Else
             PMostraPainel(TipoPainel.ErroAtualizacao)
         End If

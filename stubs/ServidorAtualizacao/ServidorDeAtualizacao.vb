@@ -1,8 +1,9 @@
 ' Stand-in update server: answers the SOAP 1.1 calls VerificarNovaVersao and VerificarNovaVersaoPorToken
 ' of IAtualizacaoService from the update it serves, and serves that update's files.
-' Newer or not: the served version against the client's SAC_VERSAO_ATUAL as a whole number; a client
-' version that is not one (empty, or the assembly's "1.0.0.0" when no VersaoSistema is set) counts as
-' older. The token of VerificarNovaVersaoPorToken is logged, not checked.
+' Newer or not: the served version against the client's SAC_VERSAO_ATUAL (the VersaoSistema MeldeVik
+' writes: its product version, e.g. "1.0.0+<commit>"), both as a whole number n (= n.0.0.0) or a dotted
+' version, "+..." build metadata left out; a client version that is neither counts as older. The token
+' of VerificarNovaVersaoPorToken is logged, not checked.
 Imports System.IO
 Imports System.Net
 Imports System.Runtime.Serialization
@@ -20,12 +21,16 @@ Public Class ServidorDeAtualizacao
     Private Const NS_CONTRATO As String = "http://schemas.datacontract.org/2004/07/MeldeVikWCF"
 
     Private ReadOnly VPasta As String
-    Private ReadOnly VVersao As Long
+    Private ReadOnly VVersao As Version
+    Private ReadOnly VNumeroVersao As Long
     Private ReadOnly VListener As New HttpListener
 
-    Public Sub New(ByVal pasta As String, ByVal versao As Long)
+    ''' <param name="versao">A whole number (sent as SAU_VERSAO_SISTEMA) or a dotted version (sent packed, 1.2.3.4 = 1002003004).</param>
+    Public Sub New(ByVal pasta As String, ByVal versao As String)
         VPasta = Path.GetFullPath(pasta)
-        VVersao = versao
+        VVersao = FInterpretaVersao(versao)
+        If VVersao Is Nothing Then Throw New ArgumentException("versao: " & versao)
+        If Not Long.TryParse(versao, VNumeroVersao) Then VNumeroVersao = VVersao.Major * 1000000000L + VVersao.Minor * 1000000L + VVersao.Build * 1000L + VVersao.Revision
         VListener.Prefixes.Add(PREFIXO)
     End Sub
 
@@ -94,15 +99,15 @@ Public Class ServidorDeAtualizacao
     End Sub
 
     Private Function FVerificaNovaVersao(ByVal versaoCliente As String, ByVal enderecoServidor As String) As RespostaVerificacao
-        Dim VVersaoInstalada As Long
-        Dim VNovaVersao As Boolean = Not Long.TryParse(versaoCliente, VVersaoInstalada) OrElse VVersao > VVersaoInstalada
+        Dim VVersaoInstalada As Version = FInterpretaVersao(versaoCliente)
+        Dim VNovaVersao As Boolean = VVersaoInstalada Is Nothing OrElse VVersao > VVersaoInstalada
 
         Dim VArquivos As String() = Directory.GetFiles(VPasta).OrderBy(Function(a) a, StringComparer.Ordinal).ToArray()
         Dim VAtualizacao As New AtualizacaoServida With {
             .SAU_COD_ATUALIZACAO = 1,
             .SAU_DATA_DA_ATUALIZACAO = Directory.GetLastWriteTime(VPasta),
             .SAU_SITUACAO = 1,
-            .SAU_VERSAO_SISTEMA = VVersao}
+            .SAU_VERSAO_SISTEMA = VNumeroVersao}
         Dim VItens = VArquivos.Select(Function(a, i) New ArquivoServido With {
             .SAQ_COD_ARQUIVO = CShort(i + 1),
             .SAQ_COD_ATUALIZACAO = VAtualizacao.SAU_COD_ATUALIZACAO,
@@ -113,6 +118,15 @@ Public Class ServidorDeAtualizacao
             .SAQ_URL_DOWNLOAD = "http://" & enderecoServidor & CAMINHO_ARQUIVOS & Uri.EscapeDataString(Path.GetFileName(a))})
 
         Return New RespostaVerificacao With {.Item1 = VNovaVersao, .Item2 = VAtualizacao, .Item3 = VItens.ToArray()}
+    End Function
+
+    ''' <summary>"n" is n.0.0.0; "a.b[.c[.d]][+metadata]" is a.b.c.d (missing parts 0); anything else Nothing.</summary>
+    Private Shared Function FInterpretaVersao(ByVal texto As String) As Version
+        Dim VNumero As Integer, VVersao As Version = Nothing
+        texto = If(texto, "").Split("+"c)(0).Trim()
+        If Integer.TryParse(texto, VNumero) AndAlso VNumero >= 0 Then Return New Version(VNumero, 0, 0, 0)
+        If Not Version.TryParse(texto, VVersao) Then Return Nothing
+        Return New Version(VVersao.Major, VVersao.Minor, Math.Max(VVersao.Build, 0), Math.Max(VVersao.Revision, 0))
     End Function
 
     Private Function FMontaResposta(ByVal operacao As String, ByVal resposta As RespostaVerificacao) As Byte()
