@@ -743,6 +743,23 @@ Public Class FrmDetalhesInstacao
         End If
     End Sub
 
+    ''' <summary>
+    ''' Mono's combo cell neither selects the row's action in the drop-down nor maps the chosen Texto back
+    ''' through ValueMember (it parses the text as the enum and raises DataError). The drop-down starts on the
+    ''' row's action, and on that error the chosen Valor goes to the row, the edit closes and the lists are saved.
+    ''' </summary>
+    Private Sub DgvDispositivosUSBAcoes_EditingControlShowing(sender As Object, e As DataGridViewEditingControlShowingEventArgs) Handles DgvDispositivosUSBAcoes.EditingControlShowing
+        If TypeOf e.Control Is ComboBox Then CType(e.Control, ComboBox).SelectedValue = DgvDispositivosUSBAcoes.CurrentCell.Value
+    End Sub
+
+    Private Sub DgvDispositivosUSBAcoes_DataError(sender As Object, e As DataGridViewDataErrorEventArgs) Handles DgvDispositivosUSBAcoes.DataError
+        Dim VCombo As ComboBox = TryCast(DgvDispositivosUSBAcoes.EditingControl, ComboBox)
+        If e.ColumnIndex <> ColAcao.Index OrElse VCombo Is Nothing OrElse Not TypeOf VCombo.SelectedValue Is EnumAcaoDispositivoUSB Then Return
+        CType(DgvDispositivosUSBAcoes.Rows(e.RowIndex).DataBoundItem, DispositivoUsbItem).Acao = VCombo.SelectedValue
+        DgvDispositivosUSBAcoes.CancelEdit()
+        PSalvaConfiguracaoDispositivosUSB()
+    End Sub
+
 #End Region
 
 End Class
