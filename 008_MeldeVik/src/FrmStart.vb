@@ -1045,6 +1045,7 @@ Public Class FrmStart
             VFinalSenha = VMensagemDescriptografada.LastIndexOf("&a=")
         End If
 
+        If VFinalSenha < VInicioSenha Then Exit Sub 'Mensagem sem senha
         VSenha = VMensagemDescriptografada.Substring(VInicioSenha, VFinalSenha - VInicioSenha)
         VMensagemDescriptografada = VMensagemDescriptografada.Substring(0, VInicioSenha) & VMensagemDescriptografada.Substring(VFinalSenha)
         VSenhaDescriptografada = HttpUtility.UrlDecode(VSenha)
@@ -1094,7 +1095,7 @@ Public Class FrmStart
             VNaoEnviarSenhaAutenticacaoViaParametro = False
         End If
         While i < VMensagenParametrosSeparados.Length
-            Dim VParametroDefinido As String() = VMensagenParametrosSeparados(i).Split("=")
+            Dim VParametroDefinido As String() = (VMensagenParametrosSeparados(i) & "=").Split("=") 'Parte sem "=" (CON:"GOGLOBAL") fica sem valor
             If VParametroDefinido(0) = "h" Or VParametroDefinido(0) = "host" Then
                 VEnderecoDestinoAnaliseConectividade = VParametroDefinido(1)
                 ObjControleLogs.PArmazenaLogTabulado("Plugin", "INFO", "Host localizado: " & VEnderecoDestinoAnaliseConectividade)
@@ -1282,7 +1283,7 @@ PreencherSenha:
             Dim VUtilizarParametroVirtTecladoPTBR As Boolean = FCarregaConfiguracaoArquivo("UtilizarParametroVirtTecladoPTBR") = "1"
 
             VParametrosInicializacao = "-p " & VSenhaDescriptografada & " " & VParametrosInicializacao & If(VUtilizarParametroVirtTecladoPTBR, " -kb 00000409", "")
-            If FIniciaAplicativoWindows(Application.StartupPath & "\gg\" & "gg-client.exe", VParametrosInicializacao, VIDProcessoVirtualizacaoAberto) Then
+            If FIniciaAplicativoWindows(IO.Path.Combine(Application.StartupPath, "gg", "gg-client.exe"), VParametrosInicializacao, VIDProcessoVirtualizacaoAberto) Then
                 ObjControleLogs.PArmazenaLogTabulado("Plugin", "INFO", "PRealizaChamadaAberturaGG CHROME")
                 PEnviaMensagemAplicativoChrome("OK")
                 VProblemaIniciarAplicacaoFilha = False
@@ -1764,7 +1765,7 @@ PreencherSenha:
     Private Sub PAbreAplicativoGerenciamentoDeImpressaoPDF()
         Try
             VEnderecoGravacaoArquivosImpressaoPDFTsPlus = HttpUtility.UrlEncode(VEnderecoGravacaoArquivosImpressaoPDFTsPlus)
-            Process.Start(Application.StartupPath & "\" & "AlveRio.exe", VEnderecoGravacaoArquivosImpressaoPDFTsPlus & "MyPDFprinting")
+            Process.Start(IO.Path.Combine(Application.StartupPath, "AlveRio.exe"), VEnderecoGravacaoArquivosImpressaoPDFTsPlus & "MyPDFprinting")
         Catch ex As Exception
             ObjControleLogs.PArmazenaLogTabulado("Plugin", "ERRO", "Erro no PAbreAplicativoGerenciamentoDeImpressaoPDF: " & ex.Message)
         End Try
@@ -2306,7 +2307,7 @@ PreencherSenha:
             End If
             VParametroExecucaoArquivos = VEnderecoRDP6TsPlus
             VParametroExecucaoArquivos = HttpUtility.UrlEncode(VParametroExecucaoArquivos)
-            Process.Start(Application.StartupPath & "\" & "DraleTo.exe", VParametroExecucaoArquivos & "MyOpenFileLocally")
+            Process.Start(IO.Path.Combine(Application.StartupPath, "DraleTo.exe"), VParametroExecucaoArquivos & "MyOpenFileLocally")
         Catch ex As Exception
             ObjControleLogs.PArmazenaLogTabulado("Plugin", "ERRO", "Erro no PAbreAplicativoGerenciamentoAberturaArquivosEUrlsLocal: " & ex.Message)
         End Try
