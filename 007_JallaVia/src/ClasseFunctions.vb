@@ -384,7 +384,7 @@ Public Function FVerificaAcessoAdminstrador() As Boolean
         If VEnderecoChave <> "" Then
             VRegKeySkyDistribuicao = TipoRegistro
             Try
-                VRegKeySkyDistribuicao = VRegKeySkyDistribuicao.OpenSubKey(VEnderecoChave.Replace("\\", "\").Replace("\", "\\"), False)
+                VRegKeySkyDistribuicao = VRegKeySkyDistribuicao.OpenSubKey(VEnderecoChave.Replace("\\", "\"), False)
             Catch ex As Exception
                 VValorChave = ""
             End Try
@@ -402,7 +402,7 @@ Public Function FVerificaAcessoAdminstrador() As Boolean
             If VValorChave.ToString = "" Then
                 VRegKeySkyDistribuicao = RegistryKey.OpenBaseKey(RegistryHive.LocalMachine, RegistryView.Registry64)
                 Try
-                    VRegKeySkyDistribuicao = VRegKeySkyDistribuicao.OpenSubKey(VEnderecoChave.Replace("\\", "\").Replace("\", "\\"), False)
+                    VRegKeySkyDistribuicao = VRegKeySkyDistribuicao.OpenSubKey(VEnderecoChave.Replace("\\", "\"), False)
                 Catch ex As Exception
                     VValorChave = ""
                 End Try
