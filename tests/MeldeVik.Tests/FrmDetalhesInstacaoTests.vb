@@ -6,11 +6,7 @@ Imports MeldeVik
 Imports Microsoft.Win32
 Imports Xunit
 
-''' <summary>
-''' The details window's jobs as its user runs them: MeldeVik.config toggles (config of the runner's folder),
-''' the admin HKLM toggles and BrimeVik's HKCU Run value (Mono's registry), the USB grid over the WMI stand-in's
-''' bus file (STANDIN_USB_DEVICES). Every file, value and variable is put back after.
-''' </summary>
+''' <summary>The details window's jobs; MeldeVik.config, registry values and the USB bus file (WMI stand-in) put back after.</summary>
 <Collection("MeldeVik")>
 Public Class FrmDetalhesInstacaoTests
     Implements IDisposable
@@ -70,12 +66,12 @@ Public Class FrmDetalhesInstacaoTests
         Return FControle(Of CheckBox)(formulario, nome).Checked
     End Function
 
-    ''' <summary>A user's click: the box flips, then its Click handler runs.</summary>
+    ' A user's click: the box flips, then its Click handler runs.
     Private Shared Sub PClica(ByVal formulario As Form, ByVal nome As String)
         GetType(Control).GetMethod("OnClick", BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(FControle(Of CheckBox)(formulario, nome), {EventArgs.Empty})
     End Sub
 
-    ''' <summary>Opens the window and lets the USB scan (a task that comes back through Invoke) end.</summary>
+    ' Opens the window and lets the USB scan (a task that comes back through Invoke) end.
     Private Shared Function FAbreDetalhes() As FrmDetalhesInstacao
         Dim VDetalhes As New FrmDetalhesInstacao()
         VDetalhes.Show()
@@ -88,7 +84,7 @@ Public Class FrmDetalhesInstacaoTests
     End Function
 
     <Fact>
-    Public Sub Toggles_LidosPelasRegrasDeCadaChaveEGravadosNoCliqueERelidos()
+    Public Sub Toggles_LidosPelasRegrasGravadosNoCliqueERelidos()
         File.WriteAllText(VArquivoConfig, "<config><PDFPrintOption>AutoPrint</PDFPrintOption><UtilizarCamera>0</UtilizarCamera>" &
                           "<UtilizarTodosOsMonitores>sim</UtilizarTodosOsMonitores><ConfirmarConfPersonalizada>1</ConfirmarConfPersonalizada></config>")
         Using VChave = Registry.LocalMachine.CreateSubKey(VChavePlugin)
@@ -99,7 +95,7 @@ Public Class FrmDetalhesInstacaoTests
         End Using
 
         Using VDetalhes = FAbreDetalhes()
-            ' PDF: any value; credentials, USB, camera, drives: all but "0"; monitors, keyboard, confirm: only "1".
+            ' PDF: any value; credentials, camera, drives: not "0"; monitors, keyboard, confirm: "1".
             Assert.True(FMarcado(VDetalhes, "ChkAbrirAutomaticamenteImpressaoPDF"))
             Assert.True(FMarcado(VDetalhes, "ChkUtilizarCredencialGenerica"))
             Assert.False(FMarcado(VDetalhes, "ChkUtilizarCamera"))
@@ -107,7 +103,7 @@ Public Class FrmDetalhesInstacaoTests
             Assert.False(FMarcado(VDetalhes, "ChkUtilizarTodosOsMonitores"))
             Assert.True(FMarcado(VDetalhes, "ChkConfirmarConfPersonalizada"))
             Assert.False(FMarcado(VDetalhes, "ChkUtilizarTecladoAlternativo"))
-            ' Registry: updates and status on unless "0"; the other two on only with "1".
+            ' Registry: updates and status: not "0"; the other two: "1".
             Assert.True(FMarcado(VDetalhes, "ChkVerificarAtualizacoes"))
             Assert.False(FMarcado(VDetalhes, "ChkExibirStatusConexaoBarraTarefas"))
             Assert.False(FMarcado(VDetalhes, "ChkMinimizarJanelaSplashConexao"))
@@ -136,7 +132,7 @@ Public Class FrmDetalhesInstacaoTests
     End Sub
 
     <Fact>
-    Public Sub BandejaComWindows_ValorVazioLigado_CliqueRemoveEReporEntradaRunDoBrimeVik()
+    Public Sub Bandeja_VazioLigado_CliqueRemoveERepoeRunDoBrimeVik()
         Using VDetalhes = FAbreDetalhes()
             Assert.True(FMarcado(VDetalhes, "ChkIniciarSystrayComWindows"))
             PClica(VDetalhes, "ChkIniciarSystrayComWindows")
@@ -144,17 +140,17 @@ Public Class FrmDetalhesInstacaoTests
             Assert.Null(Registry.CurrentUser.OpenSubKey(VChaveRun).GetValue("BrimeVik"))
             PClica(VDetalhes, "ChkIniciarSystrayComWindows")
             Assert.Equal("1", FConfig("IniciarSystrayComWindows"))
-            ' The value BrimeVik itself writes at start: its own path, quoted.
+            ' BrimeVik's own start value: its path, quoted.
             Assert.Equal("""" & GetType(BrimeVik.MdlStartup).Assembly.Location & """", Registry.CurrentUser.OpenSubKey(VChaveRun).GetValue("BrimeVik"))
         End Using
     End Sub
 
     <Fact>
-    Public Sub GestorDeDispositivos_IgnoraTecladoMouseHubECameraVirtualizaDiscoEMantemBloqueadoFora()
+    Public Sub GestorDeDispositivos_IgnoraTecladoMouseHubVirtualizaDiscoBloqueadoFora()
         File.AppendAllLines(VBarramento, {
             VMouse & " | HIDClass | {745a17a0-74d3-11d0-b6fe-00a0c90f57da} | HidUsb | USB Input Device | USB Input Device",
             VHub & " | USB | {36fc9e60-c465-11cf-8056-444553540000} | usbhub | Generic USB Hub | Generic USB Hub",
-            "USBSTOR\DISK&VEN_SANDISK&PROD_ULTRA&REV_1.00\4C530001150930116412&0 | DiskDrive | {4d36e967-e325-11ce-bfc1-08002be10318} | disk | SanDisk Ultra USB Device | Disk drive"})
+            "USBSTOR\DISK&VEN_SANDISK&PROD_ULTRA\4C530001150930116412&0 | DiskDrive | {4d36e967-e325-11ce-bfc1-08002be10318} | disk | SanDisk Ultra | Disk drive"})
 
         Dim VEncontrados = GestorDeDispositivos.ObterListaDeDispositivosDisponiveis()
         Assert.Equal({VDisco}, VEncontrados.Virtualizar.Select(Function(d) d.Id))
@@ -167,7 +163,7 @@ Public Class FrmDetalhesInstacaoTests
     End Sub
 
     <Fact>
-    Public Sub GradeUSB_ConfigSalvaAplicada_AcaoEscolhidaResetEVirtualizarTudoGravamAsChaves()
+    Public Sub GradeUSB_SalvaAplicada_AcaoResetEVirtualizarTudoGravamChaves()
         File.WriteAllText(VArquivoConfig, "<config><DispositivosVirtualizarTodos>0</DispositivosVirtualizarTodos>" &
                           "<DispositivosNaoVirtualizados>" & VCamera.Replace("&", "&amp;") & "</DispositivosNaoVirtualizados>" &
                           "<DispositivosIgnorados>USB\VID_9999&amp;PID_0001\ausente</DispositivosIgnorados></config>")
@@ -187,7 +183,7 @@ Public Class FrmDetalhesInstacaoTests
             VCombo.SelectedValue = EnumAcaoDispositivoUSB.Virtualizar
             VGrade.EndEdit()
             Assert.False(VGrade.IsCurrentCellInEditMode)
-            ' Rebuilt from the rows alone: the saved id of a device not on the bus is gone.
+            ' Rebuilt from the rows: the id of a device not on the bus is dropped.
             Assert.Equal(VCamera & ";" & VDisco, FConfig("DispositivosVirtualizados"))
             Assert.Equal(VTeclado, FConfig("DispositivosIgnorados"))
             Assert.Equal("", FConfig("DispositivosNaoVirtualizados"))
