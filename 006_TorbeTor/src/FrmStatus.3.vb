@@ -361,9 +361,10 @@ Partial Public Class FrmStatus
     End Sub
 
     Private Sub FecharAplicacao()
-        ' The monitor thread calls this too; under Mono the tray icon can only be removed on the UI thread.
+        ' The monitor thread calls this too. Under Mono the tray icon can only be removed on the UI thread;
+        ' with no window handle to reach that thread, the process just ends (the X server drops the icon).
         If Me.InvokeRequired Then
-            Me.Invoke(Sub() FecharAplicacao())
+            If Me.IsHandleCreated Then Me.Invoke(Sub() FecharAplicacao()) Else Process.GetCurrentProcess.Kill()
             Return
         End If
         ' Closing continues even if disabling the timer throws.

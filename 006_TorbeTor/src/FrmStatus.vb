@@ -12,7 +12,7 @@ Partial Public Class FrmStatus
     Const PATH_VPPRINT_x86_REDIRECT As String = "C:\Windows\Sysnative\vpprint.exe" ' No x86, o SO redireciona para: C:\Windows\System32
     Const PATH_VPPRINT_x64_REDIRECT As String = "C:\Windows\SysWOW64\vpprint.exe" ' No x64, o SO redireciona para: C:\Windows\System32
 
-    Friend Const URL_PADRAO As String = "8.8.8.8"
+    Friend Shared ReadOnly URL_PADRAO As String = My.Settings.UrlPadrao
     Friend Const URL_PADRAO_NACIONAL As String = "registro.br"
 
 #Region " Cores "

@@ -43,6 +43,15 @@ Namespace My
                 Return defaultInstance
             End Get
         End Property
+
+        <Global.System.Configuration.ApplicationScopedSettingAttribute(),  _
+         Global.System.Diagnostics.DebuggerNonUserCodeAttribute(),  _
+         Global.System.Configuration.DefaultSettingValueAttribute("8.8.8.8")>  _
+        Public ReadOnly Property UrlPadrao() As String
+            Get
+                Return CType(Me("UrlPadrao"),String)
+            End Get
+        End Property
     End Class
 End Namespace
 
