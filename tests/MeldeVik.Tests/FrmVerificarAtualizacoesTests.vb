@@ -62,3 +62,49 @@ Public Class FrmVerificarAtualizacoesTests
         Assert.Equal("2", FStatus())
     End Sub
 End Class
+
+''' <summary>
+''' The pending-update alert's failure branch ("Update Now!" without an AlsaVio.exe among the downloaded files):
+''' status 4, the alert says so, and its first button, now "Close", closes it. (Success ends the process.)
+''' </summary>
+<Collection("MeldeVik")>
+Public Class FrmAlertaAtualizacaoTests
+    Implements IDisposable
+
+    Private ReadOnly VPastaInstalacao As String = Path.GetDirectoryName(GetType(Atualizacao).Assembly.Location)
+    Private ReadOnly VPastaUpdate As String = Path.Combine(VPastaInstalacao, "update")
+    Private ReadOnly VArquivoConfig As String = Path.Combine(VPastaInstalacao, "MeldeVik.config")
+    Private ReadOnly VConfigAnterior As Byte() = If(File.Exists(VArquivoConfig), File.ReadAllBytes(VArquivoConfig), Nothing)
+
+    Public Sub New()
+        Directory.CreateDirectory(VPastaUpdate)
+        File.WriteAllText(Path.Combine(VPastaUpdate, "LeiaMe.txt"), "versao")
+        File.WriteAllText(VArquivoConfig, "<config><StatusAtualizacaoLocal>1</StatusAtualizacaoLocal></config>")
+    End Sub
+
+    Public Sub Dispose() Implements IDisposable.Dispose
+        Directory.Delete(VPastaUpdate, True)
+        If VConfigAnterior IsNot Nothing Then File.WriteAllBytes(VArquivoConfig, VConfigAnterior) Else File.Delete(VArquivoConfig)
+    End Sub
+
+    <Fact>
+    Public Sub AtualizarAgoraSemAlsaVio_StatusQuatroEBotaoFecha()
+        Assert.True(New Atualizacao().FVerificaExisteAtualizacaoLocal())
+        Using VAlerta As New FrmAlertaAtualizacao
+            VAlerta.Show()
+            Dim VBotao = CType(VAlerta.Controls.Find("BtnConcluirAtualizado", True).Single(), Button)
+            Dim VTituloAntes = VAlerta.Controls.Find("LblTitulo", True).Single().Text
+            Dim VBotaoAntes = VBotao.Text
+
+            VBotao.PerformClick()
+
+            Assert.Equal("4", Xml.Linq.XDocument.Load(VArquivoConfig).Root.Element("StatusAtualizacaoLocal").Value)
+            Assert.NotEqual(VTituloAntes, VAlerta.Controls.Find("LblTitulo", True).Single().Text)
+            Assert.NotEqual(VBotaoAntes, VBotao.Text)
+            Assert.True(VBotao.Enabled AndAlso VAlerta.Controls.Find("BtnCancelarAtualizacao", True).Single().Enabled)
+
+            VBotao.PerformClick()
+            Assert.False(VAlerta.Visible)
+        End Using
+    End Sub
+End Class
