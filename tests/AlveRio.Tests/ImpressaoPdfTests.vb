@@ -68,7 +68,8 @@ Public Class ImpressaoPdfTests
     Public Sub NovoPdf_OpcaoConfigurada_AbreOuImprime(opcao As String, impressora As String, esperado As String)
         If esperado Is Nothing Then
             Dim VPadrao As String = New PrinterSettings().PrinterName
-            esperado = If(VPadrao = "", " -print-to-default", " -print-to """ & VPadrao & """")
+            ' The stand-in quotes only arguments with spaces.
+            esperado = If(VPadrao = "", " -print-to-default", " -print-to " & If(VPadrao.Contains(" "), """" & VPadrao & """", VPadrao))
         End If
         Using VProcesso As Process = FInicia("<config><PDFPrintOption>" & opcao & "</PDFPrintOption><PDFDirectPrinterName>" & impressora & "</PDFDirectPrinterName></config>")
             Try
