@@ -52,6 +52,8 @@ Public Class FrmStart
     End Sub
 
     Private Sub FrmStart_Load(sender As Object, e As EventArgs) Handles MyBase.Load
+        ' Mono raises Load again when ShowInTaskbar recreates the handle inside this Load.
+        If VFormStart Is Me Then Exit Sub
         Cursor.Current = Cursors.WaitCursor
         Try
             VFormStart = Me
