@@ -44,15 +44,15 @@ Module MdlFunctions
             ' Reading Length throws for a missing file, which jumps to the Catch and nothing is
             ' printed. A zero-length file is only logged as an error and is still sent.
             If objFileInfo.Length > 0 Then
-                ObjControleLogs.PArmazenaLogTabulado("Printer", "INFO", "Arquivo PDF Carregado. Endereço: " & Chr(34) & Application.StartupPath & "\ts\SumatraPDF.exe" & Chr(34), Chr(34) & VEnderecoArquivoPDF & Chr(34) & " | IMPRESSORA PADRÃO: " & NomeImpressora)
+                ObjControleLogs.PArmazenaLogTabulado("Printer", "INFO", "Arquivo PDF Carregado. Endereço: " & Chr(34) & Application.StartupPath & "\ts\SumatraPDF.exe" & Chr(34) & " " & Chr(34) & VEnderecoArquivoPDF & Chr(34) & " | IMPRESSORA PADRÃO: " & NomeImpressora)
             Else
-                ObjControleLogs.PArmazenaLogTabulado("Printer", "ERRO", " Falha no carregamento do arquivo. Endereço: " & Chr(34) & Application.StartupPath & "\ts\SumatraPDF.exe" & Chr(34), Chr(34) & VEnderecoArquivoPDF & Chr(34) & " | IMPRESSORA PADRÃO: " & NomeImpressora)
+                ObjControleLogs.PArmazenaLogTabulado("Printer", "ERRO", " Falha no carregamento do arquivo. Endereço: " & Chr(34) & Application.StartupPath & "\ts\SumatraPDF.exe" & Chr(34) & " " & Chr(34) & VEnderecoArquivoPDF & Chr(34) & " | IMPRESSORA PADRÃO: " & NomeImpressora)
             End If
 
 
             'Caso seja definido o nome da impressora. Envia o nome ($ ComandoImpressao) + Nome Imp. Entre Chr(34)
             System.Diagnostics.Process.Start(Application.StartupPath & "\ts\SumatraPDF.exe", Chr(34) & VEnderecoArquivoPDF & Chr(34) & " " & VComandoImpresao)
-            ObjControleLogs.PArmazenaLogTabulado("Printer", "INFO", "Arquivo PDF foi enviado com sucesso diretamente para a impressora padrão via SumatraPDF. Endereço: " & Chr(34) & Application.StartupPath & "\ts\SumatraPDF.exe" & Chr(34), Chr(34) & VEnderecoArquivoPDF & Chr(34) & " | IMPRESSORA PADRÃO: " & NomeImpressora)
+            ObjControleLogs.PArmazenaLogTabulado("Printer", "INFO", "Arquivo PDF foi enviado com sucesso diretamente para a impressora padrão via SumatraPDF. Endereço: " & Chr(34) & Application.StartupPath & "\ts\SumatraPDF.exe" & Chr(34) & " " & Chr(34) & VEnderecoArquivoPDF & Chr(34) & " | IMPRESSORA PADRÃO: " & NomeImpressora)
         Catch ex As Exception
             ObjControleLogs.PArmazenaLogTabulado("Printer", "ERRO", "Ocorreu um erro na tentativa de abertura do arquivo PDF através do Sumatra PDF. - ERRO:" & ex.Message, "")
         End Try
@@ -100,7 +100,7 @@ Module MdlFunctions
 
             ' The PDF path is quoted so spaces in it do not split the arguments.
             System.Diagnostics.Process.Start(Application.StartupPath & "\ts\SumatraPDF.exe", Chr(34) & VEnderecoArquivoPDF & Chr(34))
-            ObjControleLogs.PArmazenaLogTabulado("Printer", "INFO", "Arquivo PDF foi aberto com sucesso através do SumatraPDF. Endereço: " & Chr(34) & Application.StartupPath & "\ts\SumatraPDF.exe" & Chr(34), Chr(34) & VEnderecoArquivoPDF & Chr(34))
+            ObjControleLogs.PArmazenaLogTabulado("Printer", "INFO", "Arquivo PDF foi aberto com sucesso através do SumatraPDF. Endereço: " & Chr(34) & Application.StartupPath & "\ts\SumatraPDF.exe" & Chr(34) & " " & Chr(34) & VEnderecoArquivoPDF & Chr(34))
         Catch ex As Exception
             ObjControleLogs.PArmazenaLogTabulado("Printer", "ERRO", "Ocorreu um erro na tentativa de abertura do arquivo PDF através do Sumatra PDF. - ERRO:" & ex.Message, "")
         End Try
