@@ -31,8 +31,7 @@ Partial Public Class FrmStatus
         Dim AlgoFoiRecebido = _listaPacotesEnviados.Any(Function(x) x.Item3)
 
         ' If no packet in the interval got a reply, the minimum, maximum and average stay at 0 and
-        ' are logged as 0, so a logged 0 here means "no reply" rather than a zero-millisecond
-        ' response.
+        ' are logged as 0.
         If (AlgoFoiRecebido) Then
             TempoMaximoUltimoDelta = _listaPacotesEnviados.Where(Function(x) x.Item3).Max(Function(x) x.Item2)
             TempoMinimoUltimoDelta = _listaPacotesEnviados.Where(Function(x) x.Item3).Min(Function(x) x.Item2)

@@ -540,7 +540,7 @@ Partial Public Class FrmStatus
                 ' On a failed cycle the last entry is the loss just added, so the log receives
                 ' latency 0.
                 If _pingComSucesso Then
-                    EnviarLog(retornoPings.Last.Item1, retornoPings.Last.Item2)
+                    EnviarLog(retornoPings.Last.Item1, retornoPings.Last.Item2, retornoPings.Last.Item3)
                 End If
 
                 Dim totalPacotes As Long
@@ -550,10 +550,10 @@ Partial Public Class FrmStatus
                 totalPacotesPerdidos = retornoPings.Where(Function(x) Not x.Item3).Count
 
                 If totalPacotes > 0 Then
-                    ' Loss is measured against successful pings, not against all pings. For
-                    ' example, 1 lost and 4 received gives 25%, not 20%. With no successes in the
-                    ' window the previous percentage is kept.
-                    _porcentagemPacotesPerdidos = (totalPacotesPerdidos / totalPacotes) * 100
+                    ' Loss is measured against all pings, as the log's summary does: 1 lost and 4
+                    ' received gives 20%. With no successes in the window the previous percentage
+                    ' is kept.
+                    _porcentagemPacotesPerdidos = (totalPacotesPerdidos / (totalPacotes + totalPacotesPerdidos)) * 100
                 End If
 
                 ' Connected means at least one of the five newest entries succeeded. Five failures

@@ -264,15 +264,15 @@ Partial Public Class FrmStatus
         Log.EnviarLogAsync($"{data.ToString("HH:mm:ss")} - {texto}")
     End Sub
 
-    Private Sub EnviarLog(ByVal data As DateTime, ByVal millisegundos As Long)
+    Private Sub EnviarLog(ByVal data As DateTime, ByVal millisegundos As Long, ByVal recebido As Boolean)
         Dim texto As String
 
-        ' Every call counts as a sent packet. A time of 0 or less is recorded and counted as lost,
-        ' so sent always equals received plus lost.
+        ' Every call counts as a sent packet, received or lost as the ping reported it (a reply
+        ' may take 0 ms), so sent always equals received plus lost.
         _pacotesEnviadosTotal += 1
-        _listaPacotesEnviados.Add(New Tuple(Of DateTime, Long, Boolean)(data, millisegundos, millisegundos > 0))
+        _listaPacotesEnviados.Add(New Tuple(Of DateTime, Long, Boolean)(data, millisegundos, recebido))
 
-        If millisegundos > 0 Then
+        If recebido Then
             _pacotesRecebidosTotal += 1
 
             ' É feita uma estratégia aqui para evitar erro por conta de multithread

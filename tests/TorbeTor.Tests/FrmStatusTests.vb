@@ -7,7 +7,8 @@ Imports Xunit
 
 ''' <summary>
 ''' TorbeTor's jobs: the program run as MeldeVik starts it, the ping loop against a loopback host
-''' (replies of 0 ms), the ping log's summary, pause and reset, the history and information windows.
+''' (replies of 0 ms, then losses), the ping log's summary, pause and reset, the history and
+''' information windows.
 ''' </summary>
 Public Class FrmStatusTests
     Implements IDisposable
@@ -72,7 +73,7 @@ Public Class FrmStatusTests
                 Dim VLinhas = File.ReadAllLines(VLog)
                 Assert.Contains(VLinhas, Function(x) x.EndsWith(" - Server: 127.0.0.2"))
                 ' One ping every 2 s: a loop that spins would write thousands of lines.
-                Assert.InRange(VLinhas.Count(Function(x) x.Contains("Reply from 127.0.0.2")), 3, 6)
+                Assert.InRange(VLinhas.Count(Function(x) x.EndsWith("Reply from 127.0.0.2: bytes=32 time=0ms")), 3, 6)
 
                 VSleep.Kill()
                 Assert.True(VTorbeTor.WaitForExit(30000), "TorbeTor still running after its process ended")
@@ -89,7 +90,7 @@ Public Class FrmStatusTests
     End Sub
 
     <Fact>
-    Public Sub LacoDePing_RespostasDe0ms_PausaEReinicio()
+    Public Sub LacoDePing_RespostasDe0msPerdasPausaEReinicio()
         Dim VTela = FCriaTela()
         VTela.UrlConexao = "127.0.0.2"
         Dim VEcosAntes = FEcosEnviados()
@@ -101,8 +102,14 @@ Public Class FrmStatusTests
             ' loop spinning on an empty average (the machine's ICMP echo count shows it).
             Assert.InRange(FEcosEnviados() - VEcosAntes, 1, 12)
             Assert.True(CBool(FCampo(VTela, "_conectadoInternet")))
+            Assert.InRange(FMensagens(VTela.Log).Where(Function(x) x.EndsWith("Reply from 127.0.0.2: bytes=32 time=0ms")).Count(), 1, 2)
+
+            ' Losses (the broadcast address refuses the echo): the window's percentage is the
+            ' log's, losses against all pings sent.
+            VTela.UrlConexao = "127.255.255.255"
+            Thread.Sleep(4000)
+            Assert.InRange(CLng(FCampo(VTela, "_pacotesPerdidosTotal")), 1, 3)
             Dim VRespostas = FMensagens(VTela.Log).Where(Function(x) x.Contains("Reply from")).Count()
-            Assert.InRange(VRespostas, 1, 2)
 
             ' Paused: "Paused" is logged and no ping is sent.
             FChama(VTela, "PausarContinuarOperacoes")
@@ -111,6 +118,10 @@ Public Class FrmStatusTests
             Dim VMensagens = FMensagens(VTela.Log)
             Assert.EndsWith(" - Paused", VMensagens.Last())
             Assert.Equal(VRespostas, VMensagens.Where(Function(x) x.Contains("Reply from")).Count())
+            FChama(VTela, "EnviarLogResumo")
+            Dim VTotal = FMensagens(VTela.Log).Last(Function(x) x.Contains("Packets: Sent"))
+            Assert.EndsWith($"({FCampo(VTela, "_porcentagemPacotesPerdidos")}% loss)", VTotal)
+            VTela.UrlConexao = "127.0.0.2"
 
             ' Continue and reset: a new header in the log, the totals start again.
             FChama(VTela, "PausarContinuarOperacoes")
@@ -127,10 +138,10 @@ Public Class FrmStatusTests
     <Fact>
     Public Sub EnviarLog_LinhasEResumoDoIntervalo()
         Dim VTela = FCriaTela()
-        FChama(VTela, "EnviarLog", DateTime.Now, 10L)
-        FChama(VTela, "EnviarLog", DateTime.Now, 0L)
+        FChama(VTela, "EnviarLog", DateTime.Now, 10L, True)
+        FChama(VTela, "EnviarLog", DateTime.Now, 0L, False)
         ' An entry older than 10 s closes the interval: the summary follows its line.
-        FChama(VTela, "EnviarLog", DateTime.Now.AddSeconds(-11), 13L)
+        FChama(VTela, "EnviarLog", DateTime.Now.AddSeconds(-11), 13L, True)
 
         Dim VMensagens = FMensagens(VTela.Log).Select(Function(x) x.Substring(11)).ToList()
         Assert.Equal($"Reply from {VHost}: bytes=32 time=10ms", VMensagens(0))
@@ -145,8 +156,8 @@ Public Class FrmStatusTests
     Public Sub HistoricoPings_MostraLogEMetricas_IpNacionalTrocaOHost()
         ' The history window changes the host through My.Forms.FrmStatus, the program's main form.
         Dim VTela = FCriaTela(TorbeTor.My.MyProject.Forms.FrmStatus)
-        FChama(VTela, "EnviarLog", DateTime.Now, 10L)
-        FChama(VTela, "EnviarLog", DateTime.Now, 30L)
+        FChama(VTela, "EnviarLog", DateTime.Now, 10L, True)
+        FChama(VTela, "EnviarLog", DateTime.Now, 30L, True)
         VTela.Log.IniciarEnvioLog()
         Thread.Sleep(1500)
         VTela.Log.PararLog()
