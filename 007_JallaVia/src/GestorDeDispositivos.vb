@@ -13,8 +13,8 @@ Imports System.ServiceModel
 Public Class GestorDeDispositivos
 
     ''' <summary>
-    ''' Entries match as substrings of PNPClass and Service, so "usb" or "net" also catches any
-    ''' longer name that contains them.
+    ''' Entries match as substrings of PNPClass and Service, lower-cased, so "usb" or "net" also
+    ''' catches any longer name that contains them.
     ''' </summary>
     Private Shared ClassesIgnoradas() As String = New String() {"keyboard", "mouse", "image", "audio", "media", "bluetooth", "hidclass", "biometric", "usb", "sensor", "net"}
     Private Shared ServicosIgnorados() As String = New String() {"hidusb", "mouclass", "kbdclass", "usbvideo", "usbccgp", "bthusb", "usbhub", "audioendpoint", "wave"}
@@ -35,10 +35,10 @@ Public Class GestorDeDispositivos
                     Dim deveProcessar As Boolean = False
 
                     ' A hit on class, service or class GUID prefix sends the device to Ignorados.
-                    If ClassesIgnoradas.Any(Function(c) dispositivoAtual.PNPClass.Contains(c?.ToLower)) Then
+                    If ClassesIgnoradas.Any(Function(c) dispositivoAtual.PNPClass.ToLower.Contains(c?.ToLower)) Then
                         deveProcessar = True
                     End If
-                    If ServicosIgnorados.Any(Function(s) dispositivoAtual.Service.Contains(s?.ToLower)) Then
+                    If ServicosIgnorados.Any(Function(s) dispositivoAtual.Service.ToLower.Contains(s?.ToLower)) Then
                         deveProcessar = True
                     End If
 
@@ -85,7 +85,7 @@ Public Class GestorDeDispositivos
 
     ''' <summary>
     ''' Adds newly detected devices to the caller's object, which is changed in place; Ids in
-    ''' Bloquear or Ignorados stay out.
+    ''' Bloquear, Ignorados or already in Virtualizar stay out.
     ''' </summary>
     Public Shared Function MontarAtualizarConfigRdp(ByVal dispositivosConfigurados As DispositivosUsbEncontrados) As String
 
@@ -98,6 +98,10 @@ Public Class GestorDeDispositivos
             End If
 
             If (dispositivosConfigurados.Ignorados.Any(Function(b) b.Id = item.Id)) Then
+                Continue For
+            End If
+
+            If (dispositivosConfigurados.Virtualizar.Any(Function(b) b.Id = item.Id)) Then
                 Continue For
             End If
 

@@ -702,6 +702,8 @@ Public Class FrmDetalhesInstacao
 
         If BsDispositivosUSB Is Nothing OrElse ListaDispositivosUSB Is Nothing Then Return
 
+        ' Mono's grid throws when the current row is no longer in the new list.
+        BsDispositivosUSB.Position = 0
         If ChkExibirIgnorados.Checked Then
             BsDispositivosUSB.DataSource = ListaDispositivosUSB
         Else

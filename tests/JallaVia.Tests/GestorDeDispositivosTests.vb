@@ -1,3 +1,4 @@
+Imports System.IO
 Imports Xunit
 
 Public Class GestorDeDispositivosTests
@@ -19,5 +20,33 @@ Public Class GestorDeDispositivosTests
                      GestorDeDispositivos.MontarConfigRdp(GestorDeDispositivos.FParseConfigParaDispositivosUsbEncontrados("b", "", "")))
         Assert.Equal("usbdevicestoredirect:s:",
                      GestorDeDispositivos.MontarConfigRdp(GestorDeDispositivos.FParseConfigParaDispositivosUsbEncontrados("", "x", "")))
+    End Sub
+
+    <Fact>
+    Public Sub ObterLista_ClasseEServicoComoOWindowsEscreve_RdpSemRepetirOsEscolhidos()
+        Const VRede As String = "USB\VID_0BDA&PID_8153\000001"
+        Const VSensor As String = "USB\VID_1A86&PID_7523\5&1"
+        Const VImpressora As String = "USB\VID_04F9&PID_0042\A1"
+        ' The bus of the WMI stand-in, names as Windows writes them.
+        Dim VBarramento = Path.GetTempFileName()
+        File.WriteAllLines(VBarramento, {
+            VRede & " | Net | {4d36e972-e325-11ce-bfc1-08002be10318} | rtux64w10 | Realtek USB GbE | USB Ethernet adapter",
+            VSensor & " | Sensor | {5175d334-c371-4806-b3ba-71fd53c9258d} | SensorsHIDClassDriver | Light sensor | USB sensor",
+            VImpressora & " | Printer | {4d36e979-e325-11ce-bfc1-08002be10318} | usbprint | Brother HL | USB Printing Support"})
+        Environment.SetEnvironmentVariable("STANDIN_USB_DEVICES", VBarramento)
+        Try
+            Dim VEncontrados = GestorDeDispositivos.ObterListaDeDispositivosDisponiveis()
+            Assert.Equal({VRede, VSensor}, VEncontrados.Ignorados.Select(Function(d) d.Id))
+            Assert.Equal({VImpressora}, VEncontrados.Virtualizar.Select(Function(d) d.Id))
+
+            ' Saved as Virtualizar: listed once; saved as blocked: kept out.
+            Assert.Equal("usbdevicestoredirect:s:" & VImpressora,
+                         GestorDeDispositivos.MontarAtualizarConfigRdp(GestorDeDispositivos.FParseConfigParaDispositivosUsbEncontrados(VImpressora, "", "")))
+            Assert.Equal("usbdevicestoredirect:s:-" & VImpressora,
+                         GestorDeDispositivos.MontarAtualizarConfigRdp(GestorDeDispositivos.FParseConfigParaDispositivosUsbEncontrados("", "", VImpressora)))
+        Finally
+            Environment.SetEnvironmentVariable("STANDIN_USB_DEVICES", Nothing)
+            File.Delete(VBarramento)
+        End Try
     End Sub
 End Class

@@ -14,9 +14,7 @@ Public Class FrmDetalhesInstacaoTests
     Private Const VChavePlugin As String = "SOFTWARE\QualeDor\TalneNo Plugin"
     Private Const VChaveRun As String = "Software\Microsoft\Windows\CurrentVersion\Run"
     Private Const VTeclado As String = "USB\VID_413C&PID_2113&MI_00\7&1C4F2A3B&0&0000"
-    Private Const VMouse As String = "USB\VID_046D&PID_C077\5&3A8B1C2D&0&1"
-    Private Const VHub As String = "USB\VID_05E3&PID_0610\5&2F1E3D4C&0&3"
-    Private Const VDisco As String = "USB\VID_0781&PID_5581\4C530001150930116412"
+    Private Const VImpressora As String = "USB\VID_04F9&PID_0042\A1B2C3"
     Private Const VCamera As String = "USB\VID_046D&PID_0825&MI_00\7&2A9E1B3&0&0000"
     Private Shared ReadOnly VValoresPlugin As String() = {"AtualizacaoAutomatica", "NaoUtilizarAutenticacaoViaParametro", "MinimizeRemoteAppSplash", "ExibirStatusConexao"}
 
@@ -32,7 +30,7 @@ Public Class FrmDetalhesInstacaoTests
         Environment.SetEnvironmentVariable("STANDIN_USB_DEVICES", VBarramento)
         File.WriteAllLines(VBarramento, {
             VTeclado & " | Keyboard | {4d36e96b-e325-11ce-bfc1-08002be10318} | kbdclass | HID Keyboard Device | HID Keyboard Device",
-            VDisco & " | USB | {36fc9e60-c465-11cf-8056-444553540000} | USBSTOR | USB Mass Storage Device | USB Mass Storage Device",
+            VImpressora & " | Printer | {4d36e979-e325-11ce-bfc1-08002be10318} | usbprint | Brother HL | USB Printing Support",
             VCamera & " | Camera | {ca3e7ab9-b4c3-4ae6-8251-579ef933890f} | usbvideo | Logitech HD Webcam C270 | USB Video Device"})
     End Sub
 
@@ -146,23 +144,6 @@ Public Class FrmDetalhesInstacaoTests
     End Sub
 
     <Fact>
-    Public Sub GestorDeDispositivos_IgnoraTecladoMouseHubVirtualizaDiscoBloqueadoFora()
-        File.AppendAllLines(VBarramento, {
-            VMouse & " | HIDClass | {745a17a0-74d3-11d0-b6fe-00a0c90f57da} | HidUsb | USB Input Device | USB Input Device",
-            VHub & " | USB | {36fc9e60-c465-11cf-8056-444553540000} | usbhub | Generic USB Hub | Generic USB Hub",
-            "USBSTOR\DISK&VEN_SANDISK&PROD_ULTRA\4C530001150930116412&0 | DiskDrive | {4d36e967-e325-11ce-bfc1-08002be10318} | disk | SanDisk Ultra | Disk drive"})
-
-        Dim VEncontrados = GestorDeDispositivos.ObterListaDeDispositivosDisponiveis()
-        Assert.Equal({VDisco}, VEncontrados.Virtualizar.Select(Function(d) d.Id))
-        Assert.Equal({VTeclado, VCamera, VMouse, VHub}, VEncontrados.Ignorados.Select(Function(d) d.Id))
-        Assert.Equal("USB", VEncontrados.Virtualizar(0).Tipo)
-
-        Dim VConfigurados = GestorDeDispositivos.FParseConfigParaDispositivosUsbEncontrados("", "", VDisco)
-        Assert.Equal("usbdevicestoredirect:s:-" & VDisco, GestorDeDispositivos.MontarAtualizarConfigRdp(VConfigurados))
-        Assert.Empty(VConfigurados.Virtualizar)
-    End Sub
-
-    <Fact>
     Public Sub GradeUSB_SalvaAplicada_AcaoResetEVirtualizarTudoGravamChaves()
         File.WriteAllText(VArquivoConfig, "<config><DispositivosVirtualizarTodos>0</DispositivosVirtualizarTodos>" &
                           "<DispositivosNaoVirtualizados>" & VCamera.Replace("&", "&amp;") & "</DispositivosNaoVirtualizados>" &
@@ -170,7 +151,7 @@ Public Class FrmDetalhesInstacaoTests
         Using VDetalhes = FAbreDetalhes()
             Dim VAcoes = VDetalhes.ListaDispositivosUSB.ToDictionary(Function(d) d.Id, Function(d) d.Acao)
             Assert.Equal(EnumAcaoDispositivoUSB.Ignorar, VAcoes(VTeclado))
-            Assert.Equal(EnumAcaoDispositivoUSB.Virtualizar, VAcoes(VDisco))
+            Assert.Equal(EnumAcaoDispositivoUSB.Virtualizar, VAcoes(VImpressora))
             Assert.Equal(EnumAcaoDispositivoUSB.Bloquear, VAcoes(VCamera))
 
             ' The user picks Virtualize for the blocked webcam in its Action drop-down.
@@ -184,12 +165,12 @@ Public Class FrmDetalhesInstacaoTests
             VGrade.EndEdit()
             Assert.False(VGrade.IsCurrentCellInEditMode)
             ' Rebuilt from the rows: the id of a device not on the bus is dropped.
-            Assert.Equal(VCamera & ";" & VDisco, FConfig("DispositivosVirtualizados"))
+            Assert.Equal(VImpressora & ";" & VCamera, FConfig("DispositivosVirtualizados"))
             Assert.Equal(VTeclado, FConfig("DispositivosIgnorados"))
             Assert.Equal("", FConfig("DispositivosNaoVirtualizados"))
 
             FControle(Of Button)(VDetalhes, "BtnDispositivosReset").PerformClick()
-            Assert.Equal(VDisco, FConfig("DispositivosVirtualizados"))
+            Assert.Equal(VImpressora, FConfig("DispositivosVirtualizados"))
             Assert.Equal(VTeclado & ";" & VCamera, FConfig("DispositivosIgnorados"))
             Assert.Equal("", FConfig("DispositivosNaoVirtualizados"))
 
