@@ -719,8 +719,7 @@ Public Class FrmStart
             If VEndereco = "" Then
                 Return False
             End If
-            File.Exists(VEndereco)
-            Return True
+            Return File.Exists(VEndereco)
         Catch ex As Exception
             MsgBox("Ocorreu um problema no plugin Talneno." & vbNewLine & vbNewLine &
                        "Entre em contato com nosso suporte técnico e apresente a mensagem abaixo:" & vbNewLine & vbNewLine & "Erro: " & ex.Message & vbNewLine & "Local: FVerificaRegistroInternetExplorerParaChamadaDoAplicativo", MsgBoxStyle.Exclamation, "Talneno Plugin")

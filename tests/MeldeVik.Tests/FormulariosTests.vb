@@ -4,6 +4,7 @@ Imports System.Security.Cryptography
 Imports System.Windows.Forms
 Imports JallaVia
 Imports MeldeVik
+Imports Microsoft.Win32
 Imports Xunit
 
 ''' <summary>
@@ -37,6 +38,25 @@ Public Class FormulariosTests
             Assert.Contains("gg\UpdateClient.dll", VLista)
             VProblemas.Dispose()
         End Using
+    End Sub
+
+    <Fact>
+    Public Sub SemArgumento_RegistroInternetExplorerSoValeComSeuArquivo()
+        Const VChave As String = "CLSID\{1241F20B-0688-45A5-ADB2-208AFE4A5DDC}\InprocServer32"
+        Dim VAnterior = Registry.ClassesRoot.OpenSubKey(VChave)?.GetValue("")
+        Dim VArquivo = Path.GetTempFileName()
+        Try
+            Registry.ClassesRoot.CreateSubKey(VChave).SetValue("", VArquivo)
+            Using VStart As New FrmStart()
+                Dim VVerifica = GetType(FrmStart).GetMethod("FVerificaRegistroInternetExplorerParaChamadaDoAplicativo", BindingFlags.NonPublic Or BindingFlags.Instance)
+                Assert.True(CBool(VVerifica.Invoke(VStart, Nothing)))
+                File.Delete(VArquivo)
+                Assert.False(CBool(VVerifica.Invoke(VStart, Nothing)))
+            End Using
+        Finally
+            File.Delete(VArquivo)
+            If VAnterior Is Nothing Then Registry.ClassesRoot.DeleteSubKeyTree(VChave, False) Else Registry.ClassesRoot.CreateSubKey(VChave).SetValue("", VAnterior)
+        End Try
     End Sub
 
     <Fact>
