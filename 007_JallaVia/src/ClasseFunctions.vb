@@ -75,15 +75,21 @@ Public Class ClasseFunctions
 #End Region
 
 #Region "Métodos de PGravaConfiguracao"
+    ' The plugin's threads read and write the file at once: one at a time, or a reader gets a file
+    ' being rewritten (empty) and two writers collide.
+    Private Shared ReadOnly VTravaArquivoConfiguracao As New Object
+
     Friend Function FRetornaArquivoConfiguracao(Optional ByVal diretorio As String = Nothing) As XmlDocument
         Dim VCaminhoArquivo As String = Path.Combine(If(diretorio, VDiretorioLocal), ARQUIVO_CONFIGURACAO)
         Dim VRetorno As New XmlDocument
-        If File.Exists(VCaminhoArquivo) Then
-            VRetorno.Load(VCaminhoArquivo)
-        Else
-            VRetorno.AppendChild(VRetorno.CreateElement("config"))
-            VRetorno.Save(VCaminhoArquivo)
-        End If
+        SyncLock VTravaArquivoConfiguracao
+            If File.Exists(VCaminhoArquivo) Then
+                VRetorno.Load(VCaminhoArquivo)
+            Else
+                VRetorno.AppendChild(VRetorno.CreateElement("config"))
+                VRetorno.Save(VCaminhoArquivo)
+            End If
+        End SyncLock
         Return VRetorno
     End Function
 
@@ -93,17 +99,19 @@ Public Class ClasseFunctions
         documento.Save(VCaminhoArquivo)
     End Sub
     Friend Sub PGravaConfiguracao(Of T)(ByVal tag As String, ByVal conteudo As T, Optional ByVal diretorio As String = Nothing)
-        Dim document As XmlDocument = FRetornaArquivoConfiguracao(diretorio)
-        If document.GetElementsByTagName("config").Count = 0 Then
-            document.AppendChild(document.CreateElement("config"))
-        End If
-        Dim config As XmlElement = document("config")
-        If config.Item(tag) Is Nothing Then
-            config.AppendChild(document.CreateElement(tag))
-        End If
-        config.Item(tag).InnerText = conteudo.ToString()
-        config = Nothing
-        PGravaArquivo(document, diretorio)
+        SyncLock VTravaArquivoConfiguracao
+            Dim document As XmlDocument = FRetornaArquivoConfiguracao(diretorio)
+            If document.GetElementsByTagName("config").Count = 0 Then
+                document.AppendChild(document.CreateElement("config"))
+            End If
+            Dim config As XmlElement = document("config")
+            If config.Item(tag) Is Nothing Then
+                config.AppendChild(document.CreateElement(tag))
+            End If
+            config.Item(tag).InnerText = conteudo.ToString()
+            config = Nothing
+            PGravaArquivo(document, diretorio)
+        End SyncLock
     End Sub
 
     Friend Function FRetornaConfiguracao(Of T)(ByVal tag As String, Optional ByVal diretorio As String = Nothing) As T
