@@ -555,6 +555,9 @@ Public Class FrmDetalhesInstacao
         ' is enabled again.
         DgvDispositivosUSBAcoes.Enabled = False
         PConfigurarFonteAcoesUSB()
+        ' The scan's result comes back through Invoke, which needs the form's handle: a fast scan
+        ' could otherwise end before the form is shown.
+        If Not IsHandleCreated Then CreateHandle()
 
         Task.Factory.StartNew(
             Function()
@@ -580,8 +583,7 @@ Public Class FrmDetalhesInstacao
                          ' Isso deverá ser chamado via thread do winforms
                          ListaDispositivosUSB = t.Result
                          ' The continuation runs off the UI thread, so the binding work goes
-                         ' through Invoke. Invoke needs the form's handle to exist by the time the
-                         ' scan finishes.
+                         ' through Invoke, on the handle created before the scan.
                          Me.Invoke(Sub()
                                        BsDispositivosUSB.DataSource = ListaDispositivosUSB
                                        DgvDispositivosUSBAcoes.DataSource = BsDispositivosUSB

@@ -69,12 +69,12 @@ Public Class FrmDetalhesInstacaoTests
         GetType(Control).GetMethod("OnClick", BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(FControle(Of CheckBox)(formulario, nome), {EventArgs.Empty})
     End Sub
 
-    ' Opens the window and lets the USB scan (a task that comes back through Invoke) end.
+    ' Opens the window and lets the USB scan (a task that comes back through Invoke to bind the grid) end.
     Private Shared Function FAbreDetalhes() As FrmDetalhesInstacao
         Dim VDetalhes As New FrmDetalhesInstacao()
         VDetalhes.Show()
         Dim VLimite = Date.Now.AddSeconds(20)
-        While VDetalhes.ListaDispositivosUSB Is Nothing AndAlso Date.Now < VLimite
+        While FControle(Of DataGridView)(VDetalhes, "DgvDispositivosUSBAcoes").DataSource Is Nothing AndAlso Date.Now < VLimite
             Application.DoEvents()
         End While
         Application.DoEvents()
