@@ -56,7 +56,7 @@ Public Class ClasseControleDeLogs
                 If VDataUltimaModificacao < VData3DiasAtras Then
                     '' Apaga o arquivo
                     My.Computer.FileSystem.DeleteFile(VEnderecoArquivo,
-                                                      UIOption.AllDialogs,
+                                                      UIOption.OnlyErrorDialogs,
                                                       RecycleOption.DeletePermanently)
                 End If
             Next
@@ -164,7 +164,7 @@ Public Class ClasseControleDeLogs
             '' Coloca o Tipo do log
             StrLog &= Tipo & Space(20 - Len(Tipo))
             '' Coloca o Status
-            StrLog &= Status & Space(10 - Len(Status))
+            StrLog &= Status & Space(Math.Max(0, 10 - Len(Status)))
             '' Coloca a mensagem do Log
             StrLog &= Mensagem
             '' Armazena no arquivo de Log
@@ -187,7 +187,7 @@ Public Class ClasseControleDeLogs
             VMensagem = Format(Now(), "dd/MM/yyyy HH:mm:ss") & Space(25 - Len("[" & Format(Now(), "dd/MM/yyyy HH:mm:ss") & "]"))
 
             '' Coloca o Status
-            VMensagem &= Status & Space(10 - Len(Status))
+            VMensagem &= Status & Space(Math.Max(0, 10 - Len(Status)))
 
             '' Coloca a mensagem do Log
             VMensagem &= Mensagem

@@ -364,10 +364,10 @@ Public Function FVerificaAcessoAdminstrador() As Boolean
     Public Sub PGravaRegAtualizacaoAutomatica(ByVal atualizacao As Boolean)
         If atualizacao Then
             'realiza a gravação da atualização 
-            FSetaRegistroDoWindowsPeloEnderecoCompleto(EscopoRegistro.Sistema, "SOFTWARE\\QualeDor\\TalneNo Plugin", "MinimizeRemoteAppSplash", "1")
+            FSetaRegistroDoWindowsPeloEnderecoCompleto(EscopoRegistro.Sistema, "SOFTWARE\\QualeDor\\TalneNo Plugin", "AtualizacaoAutomatica", "1")
         Else
             'gravar como desativado
-            FSetaRegistroDoWindowsPeloEnderecoCompleto(EscopoRegistro.Sistema, "SOFTWARE\\QualeDor\\TalneNo Plugin", "MinimizeRemoteAppSplash", "0")
+            FSetaRegistroDoWindowsPeloEnderecoCompleto(EscopoRegistro.Sistema, "SOFTWARE\\QualeDor\\TalneNo Plugin", "AtualizacaoAutomatica", "0")
         End If
     End Sub
 
@@ -399,6 +399,7 @@ Public Function FVerificaAcessoAdminstrador() As Boolean
 
             Try
                 VValorChave = VRegKeySkyDistribuicao.GetValue(VNomeChave)
+                VRegKeySkyDistribuicao.Close()
             Catch ex As Exception
                 VValorChave = ""
             End Try
@@ -416,6 +417,7 @@ Public Function FVerificaAcessoAdminstrador() As Boolean
                 End Try
                 Try
                     VValorChave = VRegKeySkyDistribuicao.GetValue(VNomeChave)
+                    VRegKeySkyDistribuicao.Close()
                 Catch ex As Exception
                     VValorChave = ""
                 End Try
@@ -472,6 +474,7 @@ Public Function FVerificaAcessoAdminstrador() As Boolean
 
                     End Try
                 End If
+                VOpcaoRegistroLocal.Close()
             Catch ex As Exception
 
             End Try
@@ -521,6 +524,7 @@ Public Function FVerificaAcessoAdminstrador() As Boolean
 
                     End Try
                 End If
+                VOpcaoRegistroLocal.Close()
             Catch ex As Exception
 
             End Try

@@ -112,7 +112,7 @@ Public Class ClasseSecurity
             VCaracteresPermitidos = "0123456789QWERTYUIOPASDFGHJKLZXCVBNM"
         Else
             If SomenteLetrasENumeros Then
-                VCaracteresPermitidos = "0123456789QWERTYUIOPASDFGHJKLZXCVBNMqwertyuiopasdfghjklzxcvbnm!@#$%&*();"
+                VCaracteresPermitidos = "0123456789QWERTYUIOPASDFGHJKLZXCVBNMqwertyuiopasdfghjklzxcvbnm"
             Else
                 VCaracteresPermitidos = "0123456789QWERTYUIOPASDFGHJKLZXCVBNMqwertyuiopasdfghjklzxcvbnm!@#$%&*();"
             End If

@@ -95,23 +95,23 @@ Public Class DispositivoUSB
                 ' Only the first eight hex digits and the hyphen are compared, and the braces are
                 ' required. A GUID string without braces always falls through to "N/A".
                 Dim classGuid As String = If(device("ClassGuid")?.ToString().ToLower(), "")
-                If classGuid.Contains("{4d36e96c-") Then
+                If classGuid.Contains("{745a17a0-") Then
                     tipo = "HIDClass"
-                ElseIf classGuid.Contains("{4d36e96f-") Then
+                ElseIf classGuid.Contains("{6bdd1fc6-") Then
                     tipo = "Imaging"
-                ElseIf classGuid.Contains("{4d36e96d-") Then
-                    tipo = "Keyboard"
                 ElseIf classGuid.Contains("{4d36e96b-") Then
+                    tipo = "Keyboard"
+                ElseIf classGuid.Contains("{4d36e96f-") Then
                     tipo = "Mouse"
-                ElseIf classGuid.Contains("{4d36e96e-") Then
+                ElseIf classGuid.Contains("{4d36e96c-") Then
                     tipo = "Media (audio)"
                 ElseIf classGuid.Contains("{e0cbf06c-") Then
                     tipo = "Bluetooth"
-                ElseIf classGuid.Contains("{53d29ef7-") Then
+                ElseIf classGuid.Contains("{5175d334-") Then
                     tipo = "Sensors"
                 ElseIf classGuid.Contains("{4d36e97d-") Then
                     tipo = "System devices"
-                ElseIf classGuid.Contains("{745a17a0-") Then
+                ElseIf classGuid.Contains("{53d29ef7-") Then
                     tipo = "Biometric"
                 Else
                     tipo = "N/A"

@@ -45,9 +45,9 @@ Public Class GestorDeDispositivos
                     ' Only the opening part of the GUID, with its brace, is compared.
                     If dispositivoAtual.ClassGuid.Contains("{4d36e96c-") Then deveProcessar = True
                     If dispositivoAtual.ClassGuid.Contains("{4d36e96f-") Then deveProcessar = True
-                    If dispositivoAtual.ClassGuid.Contains("{4d36e96d-") Then deveProcessar = True
+                    If dispositivoAtual.ClassGuid.Contains("{6bdd1fc6-") Then deveProcessar = True
                     If dispositivoAtual.ClassGuid.Contains("{4d36e96b-") Then deveProcessar = True
-                    If dispositivoAtual.ClassGuid.Contains("{4d36e96e-") Then deveProcessar = True
+                    If dispositivoAtual.ClassGuid.Contains("{5175d334-") Then deveProcessar = True
                     If dispositivoAtual.ClassGuid.Contains("{e0cbf06c-") Then deveProcessar = True
                     If dispositivoAtual.ClassGuid.Contains("{53d29ef7-") Then deveProcessar = True
                     If dispositivoAtual.ClassGuid.Contains("{4d36e97d-") Then deveProcessar = True

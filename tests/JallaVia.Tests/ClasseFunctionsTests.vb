@@ -57,4 +57,15 @@ Public Class ClasseFunctionsTests
         Assert.Equal(VTexto, ObjFunctions.FDescarregaStringEspecial(ObjFunctions.FCarregaStringEspecial(VTexto)))
         Assert.Equal("", ObjFunctions.FCarregaStringEspecial(""))
     End Sub
+
+    <Fact>
+    Public Sub AtualizacaoAutomatica_DesligadaELigadaLidaDeVolta()
+        Try
+            ObjFunctions.PGravaRegAtualizacaoAutomatica(False)
+            Assert.False(ObjFunctions.FRetornaRegAtualizacaoAutomatica())
+        Finally
+            ObjFunctions.PGravaRegAtualizacaoAutomatica(True)
+        End Try
+        Assert.True(ObjFunctions.FRetornaRegAtualizacaoAutomatica())
+    End Sub
 End Class

@@ -27,16 +27,22 @@ Public Class GestorDeDispositivosTests
         Const VRede As String = "USB\VID_0BDA&PID_8153\000001"
         Const VSensor As String = "USB\VID_1A86&PID_7523\5&1"
         Const VImpressora As String = "USB\VID_04F9&PID_0042\A1"
+        Const VCamera As String = "USB\VID_046D&PID_0825\B2"
+        Const VLeitor As String = "USB\VID_27C6&PID_5385\C3"
         ' The bus of the WMI stand-in, names as Windows writes them.
         Dim VBarramento = Path.GetTempFileName()
         File.WriteAllLines(VBarramento, {
             VRede & " | Net | {4d36e972-e325-11ce-bfc1-08002be10318} | rtux64w10 | Realtek USB GbE | USB Ethernet adapter",
             VSensor & " | Sensor | {5175d334-c371-4806-b3ba-71fd53c9258d} | SensorsHIDClassDriver | Light sensor | USB sensor",
-            VImpressora & " | Printer | {4d36e979-e325-11ce-bfc1-08002be10318} | usbprint | Brother HL | USB Printing Support"})
+            VImpressora & " | Printer | {4d36e979-e325-11ce-bfc1-08002be10318} | usbprint | Brother HL | USB Printing Support",
+            VCamera & " |  | {6bdd1fc6-810f-11d0-bec7-08002be2092f} |  | Webcam C270 | USB camera",
+            VLeitor & " |  | {53d29ef7-377c-4d14-864b-eb3a85769359} |  | Fingerprint | USB fingerprint reader"})
         Environment.SetEnvironmentVariable("STANDIN_USB_DEVICES", VBarramento)
         Try
             Dim VEncontrados = GestorDeDispositivos.ObterListaDeDispositivosDisponiveis()
-            Assert.Equal({VRede, VSensor}, VEncontrados.Ignorados.Select(Function(d) d.Id))
+            Assert.Equal({VRede, VSensor, VCamera, VLeitor}, VEncontrados.Ignorados.Select(Function(d) d.Id))
+            ' Without PNPClass the type comes from the standard class GUID.
+            Assert.Equal({"Net", "Sensor", "Imaging", "Biometric"}, VEncontrados.Ignorados.Select(Function(d) d.Tipo))
             Assert.Equal({VImpressora}, VEncontrados.Virtualizar.Select(Function(d) d.Id))
 
             ' Saved as Virtualizar: listed once; saved as blocked: kept out.
