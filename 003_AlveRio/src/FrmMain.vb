@@ -431,6 +431,14 @@ Public Class FrmMain
 
     Private Sub PThreadEventoMoficiacaoArquivoDeMensagens(EnderecoCompletoArquivoImpressao As String)
         Try
+            ' A PDF may still be being written when its first event arrives: it is handled only
+            ' once its signature has stayed the same for a second, so the complete file is printed.
+            Dim vAssinaturaAnterior As String
+            Do
+                vAssinaturaAnterior = FAssinaturaArquivo(EnderecoCompletoArquivoImpressao)
+                Thread.Sleep(1000)
+            Loop Until FAssinaturaArquivo(EnderecoCompletoArquivoImpressao) = vAssinaturaAnterior
+
             ' Checked again at processing time, because the file may have been marked done after
             ' it was queued.
             If FJaConcluidoNestaSessao(EnderecoCompletoArquivoImpressao) Then

@@ -84,6 +84,24 @@ Public Class ImpressaoPdfTests
         End Using
     End Sub
 
+    ''' <summary>A PDF written in two parts with a pause goes to the printer once it is complete.</summary>
+    <Fact>
+    Public Sub PdfEscritoEmDuasPartes_ImprimeOCompleto()
+        Using VProcesso As Process = FInicia("<config><PDFPrintOption>AutoPrint</PDFPrintOption><PDFDirectPrinterName>Sala 2</PDFDirectPrinterName></config>")
+            Try
+                Dim VNovo As String = Path.Combine(VPasta, "grande.pdf")
+                File.WriteAllText(VNovo, "%PDF-1.4")
+                Thread.Sleep(500)
+                Assert.DoesNotContain("enviado com sucesso", FLog())
+                File.AppendAllText(VNovo, " %%EOF")
+                Assert.True(FAguarda(Function() FHospedeiro().Contains("SumatraPDF.exe " & VNovo & " -print-to ""Sala 2""")), FHospedeiro() & FLog())
+            Finally
+                VProcesso.Kill()
+                VProcesso.WaitForExit()
+            End Try
+        End Using
+    End Sub
+
     ''' <summary>
     ''' At start PDFs two or more days old are deleted; the others are the baseline, which neither the
     ''' watcher nor the 15 s folder polling hands on, while a new one is handled once.
