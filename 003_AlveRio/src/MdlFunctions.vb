@@ -42,11 +42,12 @@ Module MdlFunctions
 
 
             ' Reading Length throws for a missing file, which jumps to the Catch and nothing is
-            ' printed. A zero-length file is only logged as an error and is still sent.
+            ' printed. A zero-length file is logged as an error and not sent.
             If objFileInfo.Length > 0 Then
                 ObjControleLogs.PArmazenaLogTabulado("Printer", "INFO", "Arquivo PDF Carregado. Endereço: " & Chr(34) & Application.StartupPath & "\ts\SumatraPDF.exe" & Chr(34) & " " & Chr(34) & VEnderecoArquivoPDF & Chr(34) & " | IMPRESSORA PADRÃO: " & NomeImpressora)
             Else
                 ObjControleLogs.PArmazenaLogTabulado("Printer", "ERRO", " Falha no carregamento do arquivo. Endereço: " & Chr(34) & Application.StartupPath & "\ts\SumatraPDF.exe" & Chr(34) & " " & Chr(34) & VEnderecoArquivoPDF & Chr(34) & " | IMPRESSORA PADRÃO: " & NomeImpressora)
+                Exit Sub
             End If
 
 
@@ -190,8 +191,8 @@ Module MdlFunctions
 
         Try
 
-            ' Nothing is written when the config file does not exist. Any error is swallowed, so a
-            ' failed save passes silently.
+            ' Nothing is written when the config file does not exist. An error is logged, and the
+            ' setting is not saved.
             If System.IO.File.Exists(VEnderecoArquivoConfig) Then
                 'Carrega o arquivo de configuração
                 VArquivoConfiguracao.Load(VEnderecoArquivoConfig)
@@ -218,6 +219,7 @@ Module MdlFunctions
                 VTagInicialConfig = Nothing
             End If
         Catch ex As Exception
+            ObjControleLogs.PArmazenaLogTabulado("Printer", "ERRO", "Falha ao gravar a configuração " & NomeConfiguracao & ". - ERRO: " & ex.Message, "")
         End Try
     End Sub
     Public Function FCarregaConfiguracao(ByVal NomeConfiguracao As String) As String
