@@ -140,7 +140,7 @@ Public Class FrmPDFPrinterOption
 
             If CmbImpressao.Items.Count = 0 Then
                 CmbImpressao.Enabled = False
-                BtnAbrirEmPDF.Enabled = False
+                BtnEnviarParaImpressora.Enabled = False
 
             End If
 
