@@ -144,6 +144,9 @@ Public Class FrmMain
 
         Thread.Sleep(500)
         FswTalneNoOpenFile.EnableRaisingEvents = True
+        For Each VArquivo As String In Directory.GetFiles(VEnderecoDiretorioTalneNoOpenFile, VNomenclaturaAcsFile & "*")
+            PEventoMoficiacaoArquivoDeMensagens(FswTalneNoOpenFile, New FileSystemEventArgs(WatcherChangeTypes.Changed, VEnderecoDiretorioTalneNoOpenFile, Path.GetFileName(VArquivo)))
+        Next
     End Sub
 #End Region
 

@@ -78,6 +78,25 @@ Public Class AberturaArquivosTests
     End Sub
 
     <Fact>
+    Public Sub DoisArquivosSeguidos_OSegundoGravadoDuranteAAberturaDoPrimeiroTambemEAberto()
+        Using VProcesso As Process = FInicia(HttpUtility.UrlEncode(Path.Combine(VRaiz, "ts") & "/") & "MyOpenFileLocally")
+            Try
+                Assert.True(FAguarda(Function() File.Exists(Path.Combine(VRaiz, "ts", "MyUrls", "plugin.alive"))), FLog())
+                File.WriteAllText(Path.Combine(VPasta, "acstalneno.um.txt"), "1")
+                Assert.True(FAguarda(Function() FLog().Contains("Novo arquivo identificado. | Endereço: " & Path.Combine(VPasta, "um.txt"))), FLog())
+                File.WriteAllText(Path.Combine(VPasta, "acstalneno.dois.txt"), "2")
+
+                Assert.True(FAguarda(Function() FLog().Contains("Arquivo Carregado. Endereço: " & Path.Combine(VPasta, "dois.txt"))), FLog())
+                Assert.Equal("2", File.ReadAllText(Path.Combine(VPasta, "dois.txt")))
+                Assert.True(File.Exists(Path.Combine(VPasta, "um.txt")))
+            Finally
+                VProcesso.Kill()
+                VProcesso.WaitForExit()
+            End Try
+        End Using
+    End Sub
+
+    <Fact>
     Public Sub SemArgumento_RegistraEEncerra()
         Using VProcesso As Process = FInicia("")
             Assert.True(VProcesso.WaitForExit(30000))
