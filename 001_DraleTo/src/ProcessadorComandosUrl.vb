@@ -833,20 +833,18 @@ Public Class ProcessadorComandosUrl
     Private Sub PLimparArquivosAntigos()
         Try
             Dim pastaErro As String = Path.Combine(VDiretorio, DIRETORIO_ERRO)
-            If Not Directory.Exists(pastaErro) Then
-                Exit Sub
+            If Directory.Exists(pastaErro) Then
+                For Each arquivo As FileInfo In New DirectoryInfo(pastaErro).GetFiles()
+                    ' Error-folder files are kept for 2 days, compared in local time. Stray .tmp files
+                    ' in the watched folder are removed after 1 hour.
+                    If arquivo.LastWriteTime < DateTime.Now.AddDays(-DIAS_RETENCAO_ERRO) Then
+                        Try
+                            arquivo.Delete()
+                        Catch exApagar As Exception
+                        End Try
+                    End If
+                Next
             End If
-
-            For Each arquivo As FileInfo In New DirectoryInfo(pastaErro).GetFiles()
-                ' Error-folder files are kept for 2 days, compared in local time. Stray .tmp files
-                ' in the watched folder are removed after 1 hour.
-                If arquivo.LastWriteTime < DateTime.Now.AddDays(-DIAS_RETENCAO_ERRO) Then
-                    Try
-                        arquivo.Delete()
-                    Catch exApagar As Exception
-                    End Try
-                End If
-            Next
 
             For Each arquivo As FileInfo In New DirectoryInfo(VDiretorio).GetFiles("*.tmp")
                 If arquivo.LastWriteTime < DateTime.Now.AddHours(-1) Then
