@@ -72,9 +72,9 @@ Module MdlFunctions
                     Dim Chave As Microsoft.Win32.RegistryKey
 
                     If VChave64x = True Then
-                        Chave = RegistryKey.OpenBaseKey(RegistryHive.Users, RegistryView.Registry64).OpenSubKey(User)
+                        Chave = RegistryKey.OpenBaseKey(RegistryHive.Users, RegistryView.Registry64).OpenSubKey(User, True)
                     Else
-                        Chave = RegistryKey.OpenBaseKey(RegistryHive.Users, RegistryView.Registry32).OpenSubKey(User)
+                        Chave = RegistryKey.OpenBaseKey(RegistryHive.Users, RegistryView.Registry32).OpenSubKey(User, True)
                     End If
 
 

@@ -74,4 +74,23 @@ Public Class MdlFunctionsTests
 
         Assert.True(FExcluiRegistroDoWindows(EscopoRegistro.Usuario, "Nada", VRaiz & "\NaoExiste", False))
     End Sub
+
+    <Fact>
+    Public Sub TodosUsuarios_CriaOPrimeiroSegmentoQueFaltaEmCadaUsuario()
+        ' A profile with Software and its classes hive without it, as under HKEY_USERS.
+        Dim VUsuario As String = "S-1-5-21-" & Guid.NewGuid().ToString("N")
+        Registry.Users.CreateSubKey(VUsuario & "\Software").Close()
+        Registry.Users.CreateSubKey(VUsuario & "_Classes").Close()
+        Try
+            Assert.True(FSetaRegistroDoWindowsPeloEnderecoCompletoTodosUsuarios(VRaiz, "Valor", "x"))
+            For Each VSubchave As String In {VUsuario, VUsuario & "_Classes"}
+                Using VChave = Registry.Users.OpenSubKey(VSubchave & "\" & VRaiz)
+                    Assert.Equal("x", VChave.GetValue("Valor"))
+                End Using
+            Next
+        Finally
+            Registry.Users.DeleteSubKeyTree(VUsuario, False)
+            Registry.Users.DeleteSubKeyTree(VUsuario & "_Classes", False)
+        End Try
+    End Sub
 End Class
