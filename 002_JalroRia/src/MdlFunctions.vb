@@ -93,6 +93,7 @@ Module MdlFunctions
 
                                 End Try
                             End If
+                            ChaveBase.Close()
 
                         Catch ex As Exception
                             ' Any error while walking the path aborts the whole call, not just
@@ -147,7 +148,7 @@ Module MdlFunctions
 
         ElseIf VEscopoRegistro = EscopoRegistro.Users Then
 
-            Chave = Registry.Users.OpenSubKey(VUserSid)
+            Chave = Registry.Users.OpenSubKey(VUserSid, True)
 
         Else
             Chave = RegistryKey.OpenBaseKey(RegistryHive.LocalMachine, RegistryView.Registry32)
@@ -167,6 +168,7 @@ Module MdlFunctions
                     Catch ex As Exception
                     End Try
                 End If
+                ChaveBase.Close()
 
             Catch ex As Exception
 
@@ -213,7 +215,7 @@ Module MdlFunctions
 
         ElseIf VEscopoRegistro = EscopoRegistro.Users Then
 
-            Chave = Registry.Users.OpenSubKey(VUserSid)
+            Chave = Registry.Users.OpenSubKey(VUserSid, True)
 
         Else
             Chave = RegistryKey.OpenBaseKey(RegistryHive.LocalMachine, RegistryView.Registry64)
@@ -231,6 +233,7 @@ Module MdlFunctions
                     Catch ex As Exception
                     End Try
                 End If
+                ChaveBase.Close()
 
             Catch ex As Exception
 
