@@ -1092,6 +1092,8 @@ Public Class FrmStart
         If Not VUtilizarObrigatoriamenteMetodoPadraoDePassagemDeSenhaGGNosArgumentos Then
             'Verificação para não utilizar senha automatica GG nos parametros
             VNaoEnviarSenhaAutenticacaoViaParametro = FVerificaNaoUtilizarAutenticacaoViaParametro(VMensagem)
+            'A senha separada da mensagem (&p=) é a que a thread de controle preenche na tela
+            If VNaoEnviarSenhaAutenticacaoViaParametro Then VSenhaAutenticacaoGG = VSenhaDescriptografada
         Else
             VNaoEnviarSenhaAutenticacaoViaParametro = False
         End If
@@ -1283,7 +1285,7 @@ PreencherSenha:
         Try
             Dim VUtilizarParametroVirtTecladoPTBR As Boolean = FCarregaConfiguracaoArquivo("UtilizarParametroVirtTecladoPTBR") = "1"
 
-            VParametrosInicializacao = "-p " & VSenhaDescriptografada & " " & VParametrosInicializacao & If(VUtilizarParametroVirtTecladoPTBR, " -kb 00000409", "")
+            VParametrosInicializacao = If(VNaoEnviarSenhaAutenticacaoViaParametro, "", "-p " & VSenhaDescriptografada & " ") & VParametrosInicializacao & If(VUtilizarParametroVirtTecladoPTBR, " -kb 00000409", "")
             If FIniciaAplicativoWindows(IO.Path.Combine(Application.StartupPath, "gg", "gg-client.exe"), VParametrosInicializacao, VIDProcessoVirtualizacaoAberto) Then
                 ObjControleLogs.PArmazenaLogTabulado("Plugin", "INFO", "PRealizaChamadaAberturaGG CHROME")
                 PEnviaMensagemAplicativoChrome("OK")

@@ -62,6 +62,18 @@ Public Class ModosConexaoTests
     End Sub
 
     <Fact>
+    Public Sub UrlGoGlobal_OpcaoNoPassCmdDeixaSenhaForaDosArgumentos()
+        Dim VCifrada As String
+        Using VStart As New FrmStart()
+            VCifrada = VStart.FEncriptografaMensagem("&p=s3&a=nopasscmd")
+        End Using
+        Dim VLog As String = ""
+        FExecutaMeldeVik("meldevik://" & HttpUtility.UrlEncode(VCifrada) & "/", {}, VLog)
+        ' The first start leaves the password to the sign-in screen; without that screen (no user32 here) the retry passes it.
+        Assert.StartsWith("gg-client.exe -a nopasscmd" & Environment.NewLine, VLog.Substring(VLog.IndexOf("gg-client.exe")))
+    End Sub
+
+    <Fact>
     Public Sub Chrome_LeQuadroAbreGgClienteERespondeQuadro()
         Dim VTexto As Byte() = Encoding.ASCII.GetBytes("-h 127.0.0.1 -u ana")
         Dim VLog As String = ""
