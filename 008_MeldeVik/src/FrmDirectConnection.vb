@@ -573,7 +573,7 @@ Public Class FrmDirectConnection
             ' Mid gets length -1 and throws; the catch logs it and the clipboard is then set from
             ' an empty string.
             VClipBoardMontado = VClipBoardMontado + "RDC" + Mid(VEnderecoGravacaoArquivosImpressaoPDFTsPlus, 1, Len(VEnderecoGravacaoArquivosImpressaoPDFTsPlus) - 1) + "|"
-            VClipBoardMontado = VClipBoardMontado + "C: \Program Files (x86)\QualeDor Cloud Solutions\TalneNo Control Service\ACS_TalneNo_Client.exe" + "|"
+            VClipBoardMontado = VClipBoardMontado + "C:\Program Files (x86)\QualeDor Cloud Solutions\TalneNo Control Service\ACS_TalneNo_Client.exe" + "|"
             VClipBoardMontado = HttpUtility.UrlDecode(VClipBoardMontado)
         Catch ex As Exception
             ObjControleLogs.PArmazenaLogTabulado("Plugin", "ERRO", "Ocorreu um erro na montagem da infomação do Clipboard. | Erro: " + ex.Message, "")

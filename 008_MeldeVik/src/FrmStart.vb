@@ -1778,7 +1778,7 @@ PreencherSenha:
         Try
             VEnderecoGravacaoArquivosImpressaoPDFTsPlus = HttpUtility.UrlDecode(VEnderecoGravacaoArquivosImpressaoPDFTsPlus)
             VClipBoardConfiguracao &= "RDC" & Mid(VEnderecoGravacaoArquivosImpressaoPDFTsPlus, 1, Len(VEnderecoGravacaoArquivosImpressaoPDFTsPlus) - 1) & "|"
-            VClipBoardConfiguracao &= "C:" & " \Program Files (x86)\QualeDor Cloud Solutions\TalneNo Control Service\ACS_TalneNo_Client.exe|"
+            VClipBoardConfiguracao &= "C:\Program Files (x86)\QualeDor Cloud Solutions\TalneNo Control Service\ACS_TalneNo_Client.exe|"
             If VConteudoAplicativosConexaoRDP <> "" Then
                 VClipBoardConfiguracao &= (VConteudoAplicativosConexaoRDP & "|")
             End If
@@ -1816,7 +1816,7 @@ PreencherSenha:
         Try
             VEnderecoGravacaoArquivosImpressaoPDFTsPlus = HttpUtility.UrlDecode(VEnderecoGravacaoArquivosImpressaoPDFTsPlus)
             VClipBoardConfiguracao &= "RAS" & Mid(VEnderecoGravacaoArquivosImpressaoPDFTsPlus, 1, Len(VEnderecoGravacaoArquivosImpressaoPDFTsPlus) - 1) & "|"
-            VClipBoardConfiguracao &= "C:" & " \Program Files (x86)\QualeDor Cloud Solutions\TalneNo Control Service\ACS_TalneNo_Client.exe|"
+            VClipBoardConfiguracao &= "C:\Program Files (x86)\QualeDor Cloud Solutions\TalneNo Control Service\ACS_TalneNo_Client.exe|"
             If VConteudoAplicativosConexaoRDP <> "" Then
                 VClipBoardConfiguracao &= (VConteudoAplicativosConexaoRDP & "|")
             End If

@@ -88,6 +88,14 @@ Public Class FrmDirectConnectionTests
         End Try
     End Sub
 
+    <Fact>
+    Public Sub Clipboard_CaminhoDoClienteTsPlus()
+        Using VForm As New FrmDirectConnection()
+            FChama(VForm, "PRealizaConfiguracaoParametrosClipboardChamadaRemoteAppTSPlus")
+            Assert.Contains("|C:\Program Files (x86)\QualeDor Cloud Solutions\TalneNo Control Service\ACS_TalneNo_Client.exe|", Clipboard.GetText())
+        End Using
+    End Sub
+
     Private Shared Function FLinhasRdp(ByVal VForm As FrmDirectConnection) As String()
         Dim VArquivo = CStr(FChama(VForm, "CriarArquivoConexao"))
         Try
