@@ -163,6 +163,8 @@ Public Class FrmAlertaAtualizacao
         Try
             PContagemInicioAtualizacao()
         Catch ex As Exception
+            ' The countdown may have disabled cancel, which FormClosing reads: enable it so this close is accepted.
+            BtnCancelarAtualizacao.Enabled = True
             Me.Close()
         End Try
     End Sub
