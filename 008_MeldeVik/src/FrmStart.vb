@@ -349,17 +349,15 @@ Public Class FrmStart
     Private Sub PEnviaMensagemAplicativoChrome(stringData As String)
         Try
             'Construir Teste de Resposta.
-            Dim testMessage = Convert.ToString("{""text"": """) & stringData & """}"
+            Dim testMessage = Convert.ToString("{""text"": ") & New Web.Script.Serialization.JavaScriptSerializer().Serialize(stringData) & "}"
+            Dim VBytesMensagem As Byte() = System.Text.Encoding.UTF8.GetBytes(testMessage)
 
             'Abrir a saída padrão.
             Dim stdout__3 = Console.OpenStandardOutput()
 
-            'Escrever a mensagem anterior como um objeto JSON (em STDOUT).
-            stdout__3.WriteByte(CByte(testMessage.Length))
-            stdout__3.WriteByte(0)
-            stdout__3.WriteByte(0)
-            stdout__3.WriteByte(0)
-            Console.Write(testMessage)
+            'Escrever a mensagem anterior como um objeto JSON (em STDOUT), após seu tamanho em bytes (4 bytes).
+            stdout__3.Write(BitConverter.GetBytes(VBytesMensagem.Length), 0, 4)
+            stdout__3.Write(VBytesMensagem, 0, VBytesMensagem.Length)
 
         Catch ex As Exception
             MsgBox("Ocorreu um problema no plugin Talneno." & vbNewLine & vbNewLine &
