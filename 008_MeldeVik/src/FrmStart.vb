@@ -2070,6 +2070,7 @@ PreencherSenha:
             ObjControleLogs.PArmazenaLogTabulado("Plugin", "ERRO", $"Erro no PCarregaInformacoesParaChamadaRemoteAppTSPlus: {ex.Message}")
             MsgBox("Ocorreu um problema no plugin Talneno." & vbNewLine & vbNewLine &
                    "Entre em contato com nosso suporte técnico e apresente a mensagem abaixo:" & vbNewLine & vbNewLine & "Erro: " & ex.Message & vbNewLine & vbNewLine & "Method: PCarregaInformacoesParaChamadaRemoteAppTSPlus", MsgBoxStyle.Exclamation, "Talneno Plugin")
+            Return False
         Finally
             VConteudoArquivoAberturaRDP = VTextoArquivoRDP
         End Try
