@@ -324,7 +324,7 @@ Public Class FrmDirectConnection
         conteudoArquivo.AppendLine("auto connect:i:1")
 
         ' --- Configurações de login da sessão ---
-        conteudoArquivo.AppendLine("domain:s:''")
+        conteudoArquivo.AppendLine("domain:s:")
         ' No prompt is shown, so the username and password lines added at the end are what the
         ' client uses.
         conteudoArquivo.AppendLine("prompt for credentials on client:i:0")

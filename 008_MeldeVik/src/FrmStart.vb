@@ -2006,7 +2006,7 @@ PreencherSenha:
             PAdicionaConfiguracaoPadraoMontagemArquivoRDP(VVetorArquivoRDP, "authentication level:i:0")
             PAdicionaConfiguracaoPadraoMontagemArquivoRDP(VVetorArquivoRDP, "autoreconnection enabled:i:1")
             PAdicionaConfiguracaoPadraoMontagemArquivoRDP(VVetorArquivoRDP, "auto connect:i:1")
-            PAdicionaConfiguracaoPadraoMontagemArquivoRDP(VVetorArquivoRDP, "domain:s:''")
+            PAdicionaConfiguracaoPadraoMontagemArquivoRDP(VVetorArquivoRDP, "domain:s:")
             PAdicionaConfiguracaoPadraoMontagemArquivoRDP(VVetorArquivoRDP, "prompt for credentials on client:i:0")
             If NomeChamadaConexao <> "RDPCOMSESSAO" Then
                 PAdicionaConfiguracaoPadraoMontagemArquivoRDP(VVetorArquivoRDP, "remoteapplicationmode:i:1")
