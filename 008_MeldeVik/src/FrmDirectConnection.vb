@@ -400,7 +400,7 @@ Public Class FrmDirectConnection
 
 
                 Dim userSid As String = GetVUserSid()
-                Registry.Users.OpenSubKey(userSid)
+                Registry.Users.OpenSubKey(userSid)?.Close()
 
                 'Criação do arquivo
                 If FCriaArquivoTextoControleConfiabilidadeConexaoRDPExiste(VEnderecoDiretorioComunicacaoConfiabilidadeConexaoRDP + "\" + VNomeArquivoRDP, userSid) = True Then

@@ -1676,7 +1676,7 @@ PreencherSenha:
 
                 Dim userSid As String = GetVUserSid()
 
-                Registry.Users.OpenSubKey(userSid)
+                Registry.Users.OpenSubKey(userSid)?.Close()
 
                 If FCriaArquivoTextoControleConfiabilidadeConexaoRDPExiste(VEnderecoDiretorioComunicacaoConfiabilidadeConexaoRDP & "\" & VnomeArquivo, userSid) = True Then
                     System.Threading.Thread.Sleep(300)
