@@ -516,6 +516,7 @@ Public Class FrmDirectConnection
     Private Sub PIniciaThreadControleMinimizarSplashRemoteApp()
         Control.CheckForIllegalCrossThreadCalls = False
         VThreadControleMinimizarSplashRemoteApp = New Thread(AddressOf PThreadControleMinimizarSplashRemoteApp)
+        VThreadControleMinimizarSplashRemoteApp.IsBackground = True
         VThreadControleMinimizarSplashRemoteApp.Start()
     End Sub
 
