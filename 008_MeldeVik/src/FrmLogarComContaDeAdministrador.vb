@@ -14,10 +14,9 @@ Public Class FrmLogarComContaDeAdministrador
         '-----------------------------------------------------
         'OBJETIVO: SUBROTINA QUE EXECUTA OS PROCESSOS DE LOAD
         '-----------------------------------------------------
-        Call PColocaPermissoesDeAdministadorBotaoDeChamada()
-        ' This runs after the button setup above and sets the button text again for the system
-        ' language.
+        ' The language sets the button text first, so the shield's padding below is kept.
         Call PAplicaConfiguracoesDeLinguas()
+        Call PColocaPermissoesDeAdministadorBotaoDeChamada()
         Call MdlFunctions.PCustomizaNomesEImagens(Me, PicIcone)
     End Sub
 
