@@ -500,13 +500,14 @@ Public Class FrmDetalhesInstacao
     Private Sub BtnInstalarVirtualPrinter_Click(sender As Object, e As EventArgs) Handles BtnInstalarVirtualPrinter.Click
         ' Instalar a aplicação de forma silenciosa
         Task.Factory.StartNew(Sub()
-                                  Dim vProcessoInstalacao = New Process
+                                  Using vProcessoInstalacao = New Process
                                   ' Define parâmetros de inicialização
                                   vProcessoInstalacao.StartInfo.WorkingDirectory = Application.StartupPath
                                   vProcessoInstalacao.StartInfo.FileName = Path.Combine(Application.StartupPath, "virtual-printer.exe")
                                   vProcessoInstalacao.StartInfo.Arguments = "/SUPPRESSMSGBOXES /VERYSILENT /no_ui"
                                   ' Instala o virtual printer no ambiente
                                   vProcessoInstalacao.Start()
+                                  End Using
                               End Sub)
     End Sub
 
