@@ -96,7 +96,7 @@ Partial Public Class FrmStatus
     Private Sub AjustarTLS11()
         ' SecurityProtocol is process-wide, so this changes every later ServicePointManager
         ' connection in the process, not only the speed test.
-        System.Net.ServicePointManager.SecurityProtocol = SecurityProtocolType.Ssl3 Or SecurityProtocolType.Tls Or SecurityProtocolType.Tls11 Or SecurityProtocolType.Tls12
+        System.Net.ServicePointManager.SecurityProtocol = SecurityProtocolType.Tls Or SecurityProtocolType.Tls11 Or SecurityProtocolType.Tls12
     End Sub
 
     Private Sub MonitorarInatividadeProcessoAplicacao()

@@ -153,6 +153,12 @@ Public Class FrmStatusTests
     End Sub
 
     <Fact>
+    Public Sub TesteDeVelocidade_ListaDeProtocolosSemSsl3()
+        FChama(New FrmStatus(), "AjustarTLS11")
+        Assert.Equal(Net.SecurityProtocolType.Tls Or Net.SecurityProtocolType.Tls11 Or Net.SecurityProtocolType.Tls12, Net.ServicePointManager.SecurityProtocol)
+    End Sub
+
+    <Fact>
     Public Sub HistoricoPings_MostraLogEMetricas_IpNacionalTrocaOHost()
         ' The history window changes the host through My.Forms.FrmStatus, the program's main form.
         Dim VTela = FCriaTela(TorbeTor.My.MyProject.Forms.FrmStatus)
