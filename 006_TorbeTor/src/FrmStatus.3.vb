@@ -578,7 +578,8 @@ Partial Public Class FrmStatus
 
                 Thread.Sleep(2000)
             Catch ex As Exception
-                ' Nop
+                ' A failed cycle waits as a whole one does, so a repeating error does not spin.
+                Thread.Sleep(2000)
             End Try
         End While
     End Sub

@@ -130,6 +130,12 @@ Public Class FrmStatusTests
             Assert.False(CBool(FCampo(VTela, "_pausarOperacoes")))
             Assert.Equal(2, File.ReadAllLines(VTela.Log.ArquivoLog).Count(Function(x) x.Contains(" - Server: ")))
             Assert.InRange(CLng(FCampo(VTela, "_pacotesEnviadosTotal")), 1, 2)
+
+            ' A cycle that fails (here: no log to write to) still waits 2 s before the next ping.
+            VTela.Log = Nothing
+            VEcosAntes = FEcosEnviados()
+            Thread.Sleep(3000)
+            Assert.InRange(FEcosEnviados() - VEcosAntes, 1, 12)
         Finally
             VLaco.Abort()
         End Try
