@@ -29,7 +29,10 @@ Friend Class LogInformacoes
     End Property
 
     Friend Sub EnviarLogAsync(ByVal mensagem As String)
-        _mensagens.Enqueue(mensagem)
+        ' The writer thread dequeues while callers enqueue, so both take the queue's lock.
+        SyncLock _mensagens
+            _mensagens.Enqueue(mensagem)
+        End SyncLock
     End Sub
 
     Friend Sub IniciarEnvioLog()
@@ -88,11 +91,13 @@ Friend Class LogInformacoes
 
         ' 0 To 20 runs 21 times, so each pass takes at most 21 messages and the rest wait for
         ' later passes.
-        For i As Integer = 0 To 20
-            If _mensagens.Count > 0 Then
-                mensagens.Add(_mensagens.Dequeue)
-            End If
-        Next
+        SyncLock _mensagens
+            For i As Integer = 0 To 20
+                If _mensagens.Count > 0 Then
+                    mensagens.Add(_mensagens.Dequeue)
+                End If
+            Next
+        End SyncLock
 
         Return mensagens
     End Function

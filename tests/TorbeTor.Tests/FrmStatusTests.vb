@@ -159,6 +159,18 @@ Public Class FrmStatusTests
     End Sub
 
     <Fact>
+    Public Sub EnviarLogAsync_EnquantoOGravadorRetira_NenhumaMensagemSePerde()
+        Dim VLog As New LogInformacoes(VHost)
+        VArquivos.Add(VLog.ArquivoLog)
+        Dim VRetiradas As New List(Of String)
+        Dim VEnvio = Tasks.Task.Run(Sub() Enumerable.Range(0, 200000).ToList().ForEach(Sub(i) VLog.EnviarLogAsync(i.ToString())))
+        Do
+            VRetiradas.AddRange(DirectCast(FChama(VLog, "RetornarMensagens"), List(Of String)))
+        Loop While Not VEnvio.IsCompleted OrElse FMensagens(VLog).Count > 0
+        Assert.Equal(Enumerable.Range(0, 200000).Select(Function(x) x.ToString()), VRetiradas)
+    End Sub
+
+    <Fact>
     Public Sub TesteDeVelocidade_ListaDeProtocolosSemSsl3()
         FChama(New FrmStatus(), "AjustarTLS11")
         Assert.Equal(Net.SecurityProtocolType.Tls Or Net.SecurityProtocolType.Tls11 Or Net.SecurityProtocolType.Tls12, Net.ServicePointManager.SecurityProtocol)
