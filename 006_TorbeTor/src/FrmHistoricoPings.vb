@@ -279,7 +279,10 @@ Public Class FrmHistoricoPings
         Try
             CarregarLog()
         Catch ex As Exception
+            ' The timer waits while the warning is open, so a failing reload shows one box at a time.
+            TmrRefresh.Enabled = False
             MessageBox.Show(ex.Message, Me._tituloJanelaHistorico, MessageBoxButtons.OK, MessageBoxIcon.Warning)
+            TmrRefresh.Enabled = ChkAtualizarLog.Checked
         End Try
     End Sub
 
