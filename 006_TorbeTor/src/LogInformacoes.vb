@@ -69,18 +69,20 @@ Friend Class LogInformacoes
 
     Private Sub EnviarLog(ByVal mensagem As String)
 
-        Dim mensagems As List(Of String)
+        ' Messages taken from the queue stay here until a pass writes them.
+        Dim mensagems As New List(Of String)
         While Not _cancelar
             Try
 
-                mensagems = RetornarMensagens()
+                mensagems.AddRange(RetornarMensagens())
                 Using arquivo As StreamWriter = New StreamWriter(ArquivoLog, True)
                     mensagems.ForEach(Sub(x) arquivo.WriteLine(x))
                 End Using
+                mensagems.Clear()
 
                 Thread.Sleep(1000)
             Catch ex As Exception
-
+                Thread.Sleep(1000)
             End Try
         End While
 
