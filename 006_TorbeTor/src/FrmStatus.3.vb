@@ -619,18 +619,19 @@ Partial Public Class FrmStatus
 
     Private Function RealizarPing(ByRef latencia As Long) As Boolean
         Try
-            Dim ping As New Ping
+            Using ping As New Ping
 
-            ' The timeout is 1000 ms. New Byte(32) gives 33 bytes, because a VB array bound is the
-            ' last index, not the length. Any non-success status or exception falls through to the
-            ' failure path with latency set to 0.
-            Dim reply As PingReply = ping.Send(UrlConexao, 1000, New Byte(32) {}, New PingOptions())
+                ' The timeout is 1000 ms. New Byte(32) gives 33 bytes, because a VB array bound is the
+                ' last index, not the length. Any non-success status or exception falls through to the
+                ' failure path with latency set to 0.
+                Dim reply As PingReply = ping.Send(UrlConexao, 1000, New Byte(32) {}, New PingOptions())
 
-            If reply.Status = IPStatus.Success Then
-                latencia = reply.RoundtripTime
+                If reply.Status = IPStatus.Success Then
+                    latencia = reply.RoundtripTime
 
-                Return True
-            End If
+                    Return True
+                End If
+            End Using
         Catch ex As Exception
             ' Nop
         End Try
