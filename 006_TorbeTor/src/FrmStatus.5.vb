@@ -291,7 +291,14 @@ Partial Public Class FrmStatus
                                 ' Silent switches, so the install runs with no installer windows
                                 ' or message boxes.
                                 p.StartInfo.Arguments = "/SUPPRESSMSGBOXES /VERYSILENT /no_ui"
-                                p.Start()
+                                ' A failed start is shown here; the task itself is not observed.
+                                Try
+                                  p.Start()
+                                Catch ex As Exception
+                                  MessageBox.Show(ex.Message, _tituloJanela, MessageBoxButtons.OK, MessageBoxIcon.Exclamation)
+                                Finally
+                                  p.Dispose()
+                                End Try
 
                               End Sub)
 
