@@ -25,11 +25,13 @@ Friend Class RegistroWindows
             Catch ex As Exception
                 retorno = ""
             End Try
+            If key IsNot tipoRegistro Then key?.Close()
 
             ' A 32-bit process sees a redirected LocalMachine, so an empty result is retried in
             ' the 64-bit view. This retry always uses LocalMachine, whatever tipoRegistro is.
             If String.IsNullOrWhiteSpace(retorno) Then
-                key = RegistryKey.OpenBaseKey(RegistryHive.LocalMachine, RegistryView.Registry64)
+                Dim chaveBase As RegistryKey = RegistryKey.OpenBaseKey(RegistryHive.LocalMachine, RegistryView.Registry64)
+                key = chaveBase
                 Try
                     key = key.OpenSubKey(enderecoChave.Replace("\\", "\").Replace("\", "\\"), False)
                 Catch ex As Exception
@@ -40,6 +42,8 @@ Friend Class RegistroWindows
                 Catch ex As Exception
                     retorno = ""
                 End Try
+                key?.Close()
+                chaveBase.Close()
             End If
         End If
         If String.IsNullOrWhiteSpace(retorno) Then retorno = String.Empty
