@@ -293,11 +293,11 @@ Partial Public Class FrmStatus
                                 p.StartInfo.Arguments = "/SUPPRESSMSGBOXES /VERYSILENT /no_ui"
                                 ' A failed start is shown here; the task itself is not observed.
                                 Try
-                                  p.Start()
+                                    p.Start()
                                 Catch ex As Exception
-                                  MessageBox.Show(ex.Message, _tituloJanela, MessageBoxButtons.OK, MessageBoxIcon.Exclamation)
+                                    MessageBox.Show(ex.Message, _tituloJanela, MessageBoxButtons.OK, MessageBoxIcon.Exclamation)
                                 Finally
-                                  p.Dispose()
+                                    p.Dispose()
                                 End Try
 
                               End Sub)
