@@ -409,7 +409,8 @@ Public Function FVerificaAcessoAdminstrador() As Boolean
             End If
 
             If VValorChave.ToString = "" Then
-                VRegKeySkyDistribuicao = RegistryKey.OpenBaseKey(RegistryHive.LocalMachine, RegistryView.Registry64)
+                Dim VChaveBase64 As RegistryKey = RegistryKey.OpenBaseKey(RegistryHive.LocalMachine, RegistryView.Registry64)
+                VRegKeySkyDistribuicao = VChaveBase64
                 Try
                     VRegKeySkyDistribuicao = VRegKeySkyDistribuicao.OpenSubKey(VEnderecoChave.Replace("\\", "\"), False)
                 Catch ex As Exception
@@ -421,6 +422,7 @@ Public Function FVerificaAcessoAdminstrador() As Boolean
                 Catch ex As Exception
                     VValorChave = ""
                 End Try
+                VChaveBase64.Close()
             End If
         End If
 
