@@ -45,7 +45,7 @@ Public Class FrmMain
             FswTalneNoOpenFile = New FileSystemWatcher()
             FswTalneNoOpenFile.NotifyFilter = (NotifyFilters.LastWrite)
             FswTalneNoOpenFile.Path = VEnderecoDiretorioTalneNoOpenFile
-            AddHandler FswTalneNoOpenFile.Changed, AddressOf PEventoMoficiacaoArquivoDeMensagens
+            AddHandler FswTalneNoOpenFile.Changed, AddressOf PEventoModificacaoArquivoDeMensagens
 
             FswTalneNoOpenFile.EnableRaisingEvents = True
 
@@ -83,7 +83,7 @@ Public Class FrmMain
 #End Region
 
 #Region "Rotinas para Abertura de Arquivos - Adicionada Thread para evitar erros de acessos a arquivos criados."
-    Private Sub PEventoMoficiacaoArquivoDeMensagens(ByVal source As Object, ByVal e As System.IO.FileSystemEventArgs)
+    Private Sub PEventoModificacaoArquivoDeMensagens(ByVal source As Object, ByVal e As System.IO.FileSystemEventArgs)
         Try
             Dim VEnderecoArquivoACS As String = e.FullPath.Replace(VNomenclaturaAcsFile, "")
             ObjControleLogs.PArmazenaLogTabulado("ACSOpenFile", "INFO", "Novo arquivo identificado. | Arquivo sem nomenclatura: " & VEnderecoArquivoACS, "")
@@ -119,7 +119,7 @@ Public Class FrmMain
 
             FswTalneNoOpenFile.EnableRaisingEvents = False
 
-            VThreadEventoModificacaoTalneNoOpenFile = New Thread(Sub() PThreadEventoMoficiacaoArquivoDeMensagens(VEnderecoArquivoACS))
+            VThreadEventoModificacaoTalneNoOpenFile = New Thread(Sub() PThreadEventoModificacaoArquivoDeMensagens(VEnderecoArquivoACS))
             VThreadEventoModificacaoTalneNoOpenFile.Start()
 
         Catch EVBS As Exception
@@ -128,7 +128,7 @@ Public Class FrmMain
 
     End Sub
 
-    Private Sub PThreadEventoMoficiacaoArquivoDeMensagens(ByVal EnderecoCompletoArquivo As String)
+    Private Sub PThreadEventoModificacaoArquivoDeMensagens(ByVal EnderecoCompletoArquivo As String)
         Try
             ObjControleLogs.PArmazenaLogTabulado("ACSOpenFile", "INFO", "Novo arquivo identificado. | Endereço: " & EnderecoCompletoArquivo, "")
 
@@ -145,7 +145,7 @@ Public Class FrmMain
         Thread.Sleep(500)
         FswTalneNoOpenFile.EnableRaisingEvents = True
         For Each VArquivo As String In Directory.GetFiles(VEnderecoDiretorioTalneNoOpenFile, VNomenclaturaAcsFile & "*")
-            PEventoMoficiacaoArquivoDeMensagens(FswTalneNoOpenFile, New FileSystemEventArgs(WatcherChangeTypes.Changed, VEnderecoDiretorioTalneNoOpenFile, Path.GetFileName(VArquivo)))
+            PEventoModificacaoArquivoDeMensagens(FswTalneNoOpenFile, New FileSystemEventArgs(WatcherChangeTypes.Changed, VEnderecoDiretorioTalneNoOpenFile, Path.GetFileName(VArquivo)))
         Next
     End Sub
 #End Region
