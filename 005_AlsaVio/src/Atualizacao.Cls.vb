@@ -643,8 +643,8 @@ Finalizar:
 
             For Each item In Directory.GetFiles(DiretorioBackup)
 
-                Dim arquvoBackup As String = item
-                Dim arquivoOriginal As String = Path.Combine(DiretorioLocal, Path.GetFileName(arquvoBackup))
+                Dim arquivoBackup As String = item
+                Dim arquivoOriginal As String = Path.Combine(DiretorioLocal, Path.GetFileName(arquivoBackup))
 
                 If Not listaIgnorar.Exists(Function(x) x.ToLower = arquivoOriginal.ToLower) Then
 
@@ -654,13 +654,13 @@ Finalizar:
                         ' current versions stay as they are.
                         If _listaArquivosCopiados.Exists(Function(x) x.ToLower = arquivoOriginal.ToLower) Then
 
-                            File.Copy(arquvoBackup, arquivoOriginal, True)
+                            File.Copy(arquivoBackup, arquivoOriginal, True)
                             EnviarEventoArquivoRestaurado(arquivoOriginal)
 
                         End If
 
                     Catch ex As Exception
-                        EnviarEventoErro(TipoErroAtualizacao.ErroRestaurarBackupArquivos, Path.GetFileName(arquvoBackup))
+                        EnviarEventoErro(TipoErroAtualizacao.ErroRestaurarBackupArquivos, Path.GetFileName(arquivoBackup))
                     End Try
 
                 End If
@@ -717,7 +717,7 @@ Finalizar:
 #End Region
 
 #Region "Servicos"
-    Private Function VerificarServicosRondando(nomeServico As String) As Boolean
+    Private Function VerificarServicosRodando(nomeServico As String) As Boolean
         Dim sc As ServiceController
 
         sc = ServiceController.GetServices().FirstOrDefault(

@@ -40,7 +40,7 @@ Public Class FrmAtualizacao
     Private _detalhesEsconder As String
     Private _fechar As String
     Private _statusInicio As String
-    Private _statusVerificandoPermissaoDireotrio As String
+    Private _statusVerificandoPermissaoDiretorio As String
     Private _statusFinalizandoServicos As String
     Private _statusFinalizandoProcessos As String
     Private _statusRealizandoBackupArquivos As String
@@ -94,7 +94,7 @@ Public Class FrmAtualizacao
                 Me._detalhesEsconder = "Esconder Detalhes"
                 Me._fechar = "Concluir"
                 Me._statusInicio = "Iniciando"
-                Me._statusVerificandoPermissaoDireotrio = "Verificando Permissão de Diretórios"
+                Me._statusVerificandoPermissaoDiretorio = "Verificando Permissão de Diretórios"
                 Me._statusFinalizandoServicos = "Finalizando Serviços"
                 Me._statusFinalizandoProcessos = "Finalizando Processos"
                 Me._statusRealizandoBackupArquivos = "Realizando Backup de Arquivos"
@@ -120,7 +120,7 @@ Public Class FrmAtualizacao
                 Me._detalhesEsconder = "Hide Details"
                 Me._fechar = "Finish"
                 Me._statusInicio = "Initializing"
-                Me._statusVerificandoPermissaoDireotrio = "Checking Directory Permission"
+                Me._statusVerificandoPermissaoDiretorio = "Checking Directory Permission"
                 Me._statusFinalizandoServicos = "Stopping Services"
                 Me._statusFinalizandoProcessos = "Finishing Processes"
                 Me._statusRealizandoBackupArquivos = "Backing Up Files"
@@ -146,7 +146,7 @@ Public Class FrmAtualizacao
                 Me._detalhesEsconder = "Esconder Detalles"
                 Me._fechar = "Cerrar"
                 Me._statusInicio = "Comienzo"
-                Me._statusVerificandoPermissaoDireotrio = "Comprobación de Permisos de Directorios"
+                Me._statusVerificandoPermissaoDiretorio = "Comprobación de Permisos de Directorios"
                 Me._statusFinalizandoServicos = "Parar Servicios"
                 Me._statusFinalizandoProcessos = "Parar Procesos"
                 Me._statusRealizandoBackupArquivos = "Realizar Copias de Seguridad de Archivos"
@@ -248,7 +248,7 @@ Public Class FrmAtualizacao
                 Case Atualizacao.StatusAtualizacao.Inicio
                     Me.LblStatusProcessamento.Text = Me._statusInicio
                 Case Atualizacao.StatusAtualizacao.VerificandoPermissaoDiretorio
-                    Me.LblStatusProcessamento.Text = Me._statusVerificandoPermissaoDireotrio
+                    Me.LblStatusProcessamento.Text = Me._statusVerificandoPermissaoDiretorio
                 Case Atualizacao.StatusAtualizacao.FinalizandoServicos
                     Me.LblStatusProcessamento.Text = Me._statusFinalizandoServicos
                 Case Atualizacao.StatusAtualizacao.EncerrandoProcessos
