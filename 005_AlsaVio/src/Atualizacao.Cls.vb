@@ -293,8 +293,8 @@ Finalizar:
     Private Function EncerrarServicoMeldeVik() As Boolean
         EnviarEventoStatus(StatusAtualizacao.FinalizandoServicos)
         Try
-            Dim nomeServicoPlugin = "TalneNoServiceUpdatePlugin"
-            Dim nomeServicoPluginUpdate = "TalneNoServicePlugin"
+            Dim nomeServicoPluginUpdate = "TalneNoServiceUpdatePlugin"
+            Dim nomeServicoPlugin = "TalneNoServicePlugin"
             Try
                 EncerrarProcesso("JalroRia")
             Catch ex As Exception
@@ -307,13 +307,13 @@ Finalizar:
 
             End Try
 
-            Using sc = ServiceController.GetServices().FirstOrDefault(Function(x) x.ServiceName = nomeServicoPlugin)
+            Using sc = ServiceController.GetServices().FirstOrDefault(Function(x) x.ServiceName = nomeServicoPluginUpdate)
 
                 If sc Is Nothing Then
                     'Não tinha serviço ativo, deixar passar
-                    EnviarStatusEventoServico(nomeServicoPlugin & ": Not Found")
+                    EnviarStatusEventoServico(nomeServicoPluginUpdate & ": Not Found")
                 Else
-                    EnviarStatusEventoServico(nomeServicoPlugin & ": " & sc.Status.ToString)
+                    EnviarStatusEventoServico(nomeServicoPluginUpdate & ": " & sc.Status.ToString)
                     Try
                         sc.Stop()
                     Catch ex As Exception
@@ -323,7 +323,7 @@ Finalizar:
             End Using
 
 
-            Using sc = ServiceController.GetServices().FirstOrDefault(Function(x) x.ServiceName = nomeServicoPluginUpdate)
+            Using sc = ServiceController.GetServices().FirstOrDefault(Function(x) x.ServiceName = nomeServicoPlugin)
 
                 If sc Is Nothing Then
                     'Não tinha serviço ativo, deixar passar
@@ -340,12 +340,12 @@ Finalizar:
                 ' Status is not refreshed after Stop here. If the service is not yet Stopped, a
                 ' .stop marker file is written next to the plugin and the status is polled.
                 If sc.Status <> ServiceControllerStatus.Stopped Then
-                    File.WriteAllText(Path.Combine(DiretorioLocal, nomeServicoPluginUpdate & ".stop"), "Encerrar servico")
+                    File.WriteAllText(Path.Combine(DiretorioLocal, nomeServicoPlugin & ".stop"), "Encerrar servico")
 
-                    If File.Exists(Path.Combine(DiretorioLocal, nomeServicoPluginUpdate & ".stop")) Then
-                        LogarInformacao("Arquivo existe: " & Path.Combine(DiretorioLocal, nomeServicoPluginUpdate & ".stop"))
+                    If File.Exists(Path.Combine(DiretorioLocal, nomeServicoPlugin & ".stop")) Then
+                        LogarInformacao("Arquivo existe: " & Path.Combine(DiretorioLocal, nomeServicoPlugin & ".stop"))
                     Else
-                        LogarInformacao("Arquivo NÃO existe: " & Path.Combine(DiretorioLocal, nomeServicoPluginUpdate & ".stop"))
+                        LogarInformacao("Arquivo NÃO existe: " & Path.Combine(DiretorioLocal, nomeServicoPlugin & ".stop"))
                     End If
 
                     Thread.Sleep(100)
@@ -357,15 +357,15 @@ Finalizar:
                         If sc.Status = ServiceControllerStatus.Stopped Then
                             Return True
                         Else
-                            If File.Exists(Path.Combine(DiretorioLocal, nomeServicoPluginUpdate & ".stop")) Then
-                                LogarInformacao("Arquivo existe: " & Path.Combine(DiretorioLocal, nomeServicoPluginUpdate & ".stop"))
+                            If File.Exists(Path.Combine(DiretorioLocal, nomeServicoPlugin & ".stop")) Then
+                                LogarInformacao("Arquivo existe: " & Path.Combine(DiretorioLocal, nomeServicoPlugin & ".stop"))
                             Else
-                                LogarInformacao("Arquivo NÃO existe: " & Path.Combine(DiretorioLocal, nomeServicoPluginUpdate & ".stop"))
+                                LogarInformacao("Arquivo NÃO existe: " & Path.Combine(DiretorioLocal, nomeServicoPlugin & ".stop"))
                             End If
                             Thread.Sleep(1000)
                         End If
                     Next
-                    EnviarEventoErroPararServico(nomeServicoPluginUpdate)
+                    EnviarEventoErroPararServico(nomeServicoPlugin)
                     Return False
                 Else
                     Return True
@@ -387,9 +387,9 @@ Finalizar:
     Private Sub IniciarServicoMeldeVik()
 
         Try
-            Dim nomeServicoPluginUpdate = "TalneNoServicePlugin"
+            Dim nomeServicoPlugin = "TalneNoServicePlugin"
 
-            Using sc = ServiceController.GetServices().FirstOrDefault(Function(x) x.ServiceName = nomeServicoPluginUpdate)
+            Using sc = ServiceController.GetServices().FirstOrDefault(Function(x) x.ServiceName = nomeServicoPlugin)
 
                 If sc Is Nothing Then
                     Exit Sub
@@ -397,7 +397,7 @@ Finalizar:
 
 
                 If sc.Status = ServiceControllerStatus.Stopped Then
-                    File.WriteAllText(Path.Combine(DiretorioLocal, nomeServicoPluginUpdate & ".start"), "Iniciar servico")
+                    File.WriteAllText(Path.Combine(DiretorioLocal, nomeServicoPlugin & ".start"), "Iniciar servico")
 
                     Thread.Sleep(100)
                     For i = 0 To 10
