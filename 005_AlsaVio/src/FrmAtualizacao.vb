@@ -211,10 +211,7 @@ Public Class FrmAtualizacao
     ''' </summary>
     Private Function RetornarIdioma() As TipoIdioma
 
-        Dim tipoIdiomaRetorno As TipoIdioma
-        tipoIdiomaRetorno = TipoIdioma.Portugues
-
-        Return tipoIdiomaRetorno
+        Return TipoIdioma.Portugues
 
     End Function
 
