@@ -173,7 +173,7 @@ Public Class FrmMain
             ' PEventoErroWatcher then rescans the folder.
             FswImpressaoPDFTsPlus.InternalBufferSize = 64 * 1024
 
-            AddHandler FswImpressaoPDFTsPlus.Changed, AddressOf PEventoMoficiacaoArquivoDeMensagens
+            AddHandler FswImpressaoPDFTsPlus.Changed, AddressOf PEventoModificacaoArquivoDeMensagens
             AddHandler FswImpressaoPDFTsPlus.Error, AddressOf PEventoErroWatcher
             FswImpressaoPDFTsPlus.EnableRaisingEvents = True
 
@@ -261,7 +261,7 @@ Public Class FrmMain
         Return vAssinaturaBaseline = assinaturaAtual
     End Function
 
-    Private Sub PEventoMoficiacaoArquivoDeMensagens(ByVal source As Object, ByVal e As FileSystemEventArgs)
+    Private Sub PEventoModificacaoArquivoDeMensagens(ByVal source As Object, ByVal e As FileSystemEventArgs)
         Try
             SyncLock lockDedup
                 Dim vAgora As Date = Date.Now
@@ -355,7 +355,7 @@ Public Class FrmMain
             If vCaminho Is Nothing Then Continue While
 
             Try
-                PThreadEventoMoficiacaoArquivoDeMensagens(vCaminho)
+                PThreadEventoModificacaoArquivoDeMensagens(vCaminho)
             Catch ex As Exception
                 ObjControleLogs.PArmazenaLogTabulado("Printer", "ERRO", "Erro no worker de impressão. - ERRO: " & ex.Message, "")
             Finally
@@ -429,7 +429,7 @@ Public Class FrmMain
         End SyncLock
     End Sub
 
-    Private Sub PThreadEventoMoficiacaoArquivoDeMensagens(EnderecoCompletoArquivoImpressao As String)
+    Private Sub PThreadEventoModificacaoArquivoDeMensagens(EnderecoCompletoArquivoImpressao As String)
         Try
             ' A PDF may still be being written when its first event arrives: it is handled only
             ' once its signature has stayed the same for a second, so the complete file is printed.
@@ -447,7 +447,7 @@ Public Class FrmMain
             End If
 
             Dim vOpcaoVisualizacao = MdlFunctions.FCarregaOpcaoDeVisualizacaoOuImpressaoDiretaArquivoPDF()
-            Dim vConfiguraoNomeImpressoraParaEnvioDiretoArquivo = MdlFunctions.FCarregaConfiguracaoImpressoraPraEnvioDiretoImpressao()
+            Dim vConfiguracaoNomeImpressoraParaEnvioDiretoArquivo = MdlFunctions.FCarregaConfiguracaoImpressoraPraEnvioDiretoImpressao()
 
             ObjControleLogs.PArmazenaLogTabulado("Printer", "INFO", "Evento de impressão, novo arquivo identificado. | Endereço: " & EnderecoCompletoArquivoImpressao, "")
 
@@ -465,10 +465,10 @@ Public Class FrmMain
 
             ElseIf vOpcaoVisualizacao = "AutoPrint" Then
                 ' "DEFAULT" in any letter case is replaced by the system default printer name.
-                If vConfiguraoNomeImpressoraParaEnvioDiretoArquivo.ToUpper() = "DEFAULT" Then
-                    vConfiguraoNomeImpressoraParaEnvioDiretoArquivo = MdlFunctions.FCarregaNomeImpressoraPadrao()
+                If vConfiguracaoNomeImpressoraParaEnvioDiretoArquivo.ToUpper() = "DEFAULT" Then
+                    vConfiguracaoNomeImpressoraParaEnvioDiretoArquivo = MdlFunctions.FCarregaNomeImpressoraPadrao()
                 End If
-                MdlFunctions.PEnviaParaImpressoraArquivoPDF(EnderecoCompletoArquivoImpressao, vConfiguraoNomeImpressoraParaEnvioDiretoArquivo)
+                MdlFunctions.PEnviaParaImpressoraArquivoPDF(EnderecoCompletoArquivoImpressao, vConfiguracaoNomeImpressoraParaEnvioDiretoArquivo)
                 PMarcarArquivoComoConcluidoNestaSessao(EnderecoCompletoArquivoImpressao)
 
             Else

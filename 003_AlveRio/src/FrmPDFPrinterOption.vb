@@ -42,7 +42,7 @@ Public Class FrmPDFPrinterOption
         PCarregaImpressorasLocais()
         ' The last of these two calls wins, so the preselected action on load is always opening
         ' the PDF.
-        PMarcaOpracaoEnviarParaImpressora()
+        PMarcaOpcaoEnviarParaImpressora()
         PMarcaOpcaoAbrirEmPdf()
         BringToFront()
         WindowState = FormWindowState.Normal
@@ -232,7 +232,7 @@ Public Class FrmPDFPrinterOption
         End If
     End Sub
 
-    Private Sub PMarcaOpracaoEnviarParaImpressora()
+    Private Sub PMarcaOpcaoEnviarParaImpressora()
         ' This places the check mark over the send-to-printer button.
         PicSelecionada.Location = New Point(95, 68)
         VOpcaoSelecionada = 1
@@ -253,7 +253,7 @@ Public Class FrmPDFPrinterOption
     End Sub
 
     Private Sub BtnEnviarParaImpressora_Click(sender As Object, e As EventArgs) Handles BtnEnviarParaImpressora.Click
-        PMarcaOpracaoEnviarParaImpressora()
+        PMarcaOpcaoEnviarParaImpressora()
         PRealizaOpcaoSelecionada()
     End Sub
 
@@ -310,12 +310,12 @@ Public Class FrmPDFPrinterOption
 
         ' Down and Up only mark send-to-printer. They do not perform the action.
         If e.KeyCode = Keys.Down Then
-            PMarcaOpracaoEnviarParaImpressora()
+            PMarcaOpcaoEnviarParaImpressora()
             Exit Sub
         End If
 
         If e.KeyCode = Keys.Up Then
-            PMarcaOpracaoEnviarParaImpressora()
+            PMarcaOpcaoEnviarParaImpressora()
             Exit Sub
         End If
 

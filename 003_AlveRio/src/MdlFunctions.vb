@@ -3,14 +3,14 @@ Module MdlFunctions
     'Função que fará o envio diretamente para impressora padrão ou de nome específico
     Public Sub PEnviaParaImpressoraArquivoPDF(ByVal VEnderecoArquivoPDF As String, Optional ByVal NomeImpressora As String = "")
         Try
-            Dim VComandoImpresao As String 'Comando para enviar diretamente para impressora
+            Dim VComandoImpressao As String 'Comando para enviar diretamente para impressora
 
             ' In VB a Nothing string equals "", so a null name also selects the default printer.
             If NomeImpressora = "" Then
-                VComandoImpresao = "-print-to-default"
+                VComandoImpressao = "-print-to-default"
             Else
                 ' The quotes keep printer names that contain spaces as one argument.
-                VComandoImpresao = "-print-to " & Chr(34) & NomeImpressora & Chr(34)
+                VComandoImpressao = "-print-to " & Chr(34) & NomeImpressora & Chr(34)
             End If
 
             'Caso seja utilizada a impressora. Precisamos garantir que o documento esteja sem "carregar" por outra estrutura
@@ -52,7 +52,7 @@ Module MdlFunctions
 
 
             'Caso seja definido o nome da impressora. Envia o nome ($ ComandoImpressao) + Nome Imp. Entre Chr(34)
-            System.Diagnostics.Process.Start(Application.StartupPath & "\ts\SumatraPDF.exe", Chr(34) & VEnderecoArquivoPDF & Chr(34) & " " & VComandoImpresao)
+            System.Diagnostics.Process.Start(Application.StartupPath & "\ts\SumatraPDF.exe", Chr(34) & VEnderecoArquivoPDF & Chr(34) & " " & VComandoImpressao)
             ObjControleLogs.PArmazenaLogTabulado("Printer", "INFO", "Arquivo PDF foi enviado com sucesso diretamente para a impressora padrão via SumatraPDF. Endereço: " & Chr(34) & Application.StartupPath & "\ts\SumatraPDF.exe" & Chr(34) & " " & Chr(34) & VEnderecoArquivoPDF & Chr(34) & " | IMPRESSORA PADRÃO: " & NomeImpressora)
         Catch ex As Exception
             ObjControleLogs.PArmazenaLogTabulado("Printer", "ERRO", "Ocorreu um erro na tentativa de abertura do arquivo PDF através do Sumatra PDF. - ERRO:" & ex.Message, "")
