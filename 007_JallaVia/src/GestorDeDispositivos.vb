@@ -32,28 +32,28 @@ Public Class GestorDeDispositivos
 
                 If DispositivoUSB.PossivelExtrairId(device, identityString) Then
                     Dim dispositivoAtual As New DispositivoUSB(device, identityString)
-                    Dim deveProcessar As Boolean = False
+                    Dim deveIgnorar As Boolean = False
 
                     ' A hit on class, service or class GUID prefix sends the device to Ignorados.
                     If ClassesIgnoradas.Any(Function(c) dispositivoAtual.PNPClass.ToLower.Contains(c?.ToLower)) Then
-                        deveProcessar = True
+                        deveIgnorar = True
                     End If
                     If ServicosIgnorados.Any(Function(s) dispositivoAtual.Service.ToLower.Contains(s?.ToLower)) Then
-                        deveProcessar = True
+                        deveIgnorar = True
                     End If
 
                     ' Only the opening part of the GUID, with its brace, is compared.
-                    If dispositivoAtual.ClassGuid.Contains("{4d36e96c-") Then deveProcessar = True
-                    If dispositivoAtual.ClassGuid.Contains("{4d36e96f-") Then deveProcessar = True
-                    If dispositivoAtual.ClassGuid.Contains("{6bdd1fc6-") Then deveProcessar = True
-                    If dispositivoAtual.ClassGuid.Contains("{4d36e96b-") Then deveProcessar = True
-                    If dispositivoAtual.ClassGuid.Contains("{5175d334-") Then deveProcessar = True
-                    If dispositivoAtual.ClassGuid.Contains("{e0cbf06c-") Then deveProcessar = True
-                    If dispositivoAtual.ClassGuid.Contains("{53d29ef7-") Then deveProcessar = True
-                    If dispositivoAtual.ClassGuid.Contains("{4d36e97d-") Then deveProcessar = True
-                    If dispositivoAtual.ClassGuid.Contains("{745a17a0-") Then deveProcessar = True
+                    If dispositivoAtual.ClassGuid.Contains("{4d36e96c-") Then deveIgnorar = True
+                    If dispositivoAtual.ClassGuid.Contains("{4d36e96f-") Then deveIgnorar = True
+                    If dispositivoAtual.ClassGuid.Contains("{6bdd1fc6-") Then deveIgnorar = True
+                    If dispositivoAtual.ClassGuid.Contains("{4d36e96b-") Then deveIgnorar = True
+                    If dispositivoAtual.ClassGuid.Contains("{5175d334-") Then deveIgnorar = True
+                    If dispositivoAtual.ClassGuid.Contains("{e0cbf06c-") Then deveIgnorar = True
+                    If dispositivoAtual.ClassGuid.Contains("{53d29ef7-") Then deveIgnorar = True
+                    If dispositivoAtual.ClassGuid.Contains("{4d36e97d-") Then deveIgnorar = True
+                    If dispositivoAtual.ClassGuid.Contains("{745a17a0-") Then deveIgnorar = True
 
-                    If deveProcessar Then
+                    If deveIgnorar Then
                         ' Virtualizar wins: an Id already placed there is never also listed in
                         ' Ignorados.
                         If Not dispositivosEncontrados.Virtualizar.Any(Function(j) j.Id = dispositivoAtual.Id) Then
@@ -120,17 +120,17 @@ Public Class GestorDeDispositivos
 
         ' Null or empty Ids are dropped, so they produce no stray separators.
         Dim devDontRedirect As List(Of String) = dispositivosEncontrados.Bloquear.Select(Function(i) i.Id).Where(Function(i) Not String.IsNullOrEmpty(i)).ToList
-        Dim devIgnoredList As List(Of String) = dispositivosEncontrados.Virtualizar.Select(Function(i) i.Id).Where(Function(i) Not String.IsNullOrEmpty(i)).ToList
+        Dim devRedirect As List(Of String) = dispositivosEncontrados.Virtualizar.Select(Function(i) i.Id).Where(Function(i) Not String.IsNullOrEmpty(i)).ToList
 
         config.Append(String.Join(";", devDontRedirect.Select(Function(i) String.Format("-{0}", i))))
 
-        If devIgnoredList.Any Then
+        If devRedirect.Any Then
             ' The separator goes in only when both parts are present, so the value never starts
             ' with ";".
             If devDontRedirect.Any Then
                 config.Append(";")
             End If
-            config.Append(String.Join(";", devIgnoredList))
+            config.Append(String.Join(";", devRedirect))
         End If
 
         Return config.ToString
