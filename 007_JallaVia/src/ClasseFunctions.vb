@@ -227,18 +227,18 @@ Public Class ClasseFunctions
 #End Region
 #Region "Métodos de Sistema Operacional"
 Public Function FVerificaAcessoAdminstrador() As Boolean
-    Dim identify As WindowsIdentity = WindowsIdentity.GetCurrent()
-    Dim pincipal As WindowsPrincipal = New WindowsPrincipal(identify)
-    Return pincipal.IsInRole(WindowsBuiltInRole.Administrator)
+    Dim identity As WindowsIdentity = WindowsIdentity.GetCurrent()
+    Dim principal As WindowsPrincipal = New WindowsPrincipal(identity)
+    Return principal.IsInRole(WindowsBuiltInRole.Administrator)
    End Function
     Public Function FEncerraProcesso(nomeProcesso As String) As Boolean
-        Dim processesOfOneone() As Process = Nothing
-        processesOfOneone = Process.GetProcessesByName(nomeProcesso)
-        If processesOfOneone Is Nothing OrElse processesOfOneone.Length = 0 Then
+        Dim processos() As Process = Nothing
+        processos = Process.GetProcessesByName(nomeProcesso)
+        If processos Is Nothing OrElse processos.Length = 0 Then
             Return True
         End If
         Try
-            For Each processo In processesOfOneone
+            For Each processo In processos
                 processo.Kill()
                 Thread.Sleep(100)
             Next
