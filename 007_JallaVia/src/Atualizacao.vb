@@ -42,7 +42,7 @@ Public Class Atualizacao
     Public Sub PPRealizaProcedimentoAtualizacaoServidor(Optional ByVal forcarAtualizacao As Boolean = False, Optional ByVal tokenUpdate As String = Nothing)
         Try
 
-            If (ObjFunctions.FVerificaAcessoAdminstrador) Then
+            If (ObjFunctions.FVerificaAcessoAdministrador) Then
                 ObjControleLogs.PArmazenaLogTabulado("Atualização", "INFO", "Operação realizada COM permissão ADM.")
 
                 'VERIFICA SE POSSUI ATUALIZAÇÃO EM ANDAMENTO DO SERVIÇO

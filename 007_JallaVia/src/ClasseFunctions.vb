@@ -226,7 +226,7 @@ Public Class ClasseFunctions
 
 #End Region
 #Region "Métodos de Sistema Operacional"
-Public Function FVerificaAcessoAdminstrador() As Boolean
+Public Function FVerificaAcessoAdministrador() As Boolean
     Dim identity As WindowsIdentity = WindowsIdentity.GetCurrent()
     Dim principal As WindowsPrincipal = New WindowsPrincipal(identity)
     Return principal.IsInRole(WindowsBuiltInRole.Administrator)

@@ -9,7 +9,7 @@ Public Class ClasseExecutarProcessoComoAdministrador
     Private Declare Auto Function SendMessage Lib "user32" (ByVal hWnd As IntPtr, ByVal Msg As UInt32, ByVal wParam As Integer, ByVal lParam As IntPtr) As Integer
 
     Public Function FVerificaUsuarioEAdministrador() As Boolean
-        Return ObjFunctions.FVerificaAcessoAdminstrador()
+        Return ObjFunctions.FVerificaAcessoAdministrador()
     End Function
 
     Public Function FColocaChamadaBotaoComoAdmnistrador(ByVal VBotao As Button) As Boolean
