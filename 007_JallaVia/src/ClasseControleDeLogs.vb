@@ -36,16 +36,16 @@ Public Class ClasseControleDeLogs
     Public Sub PLimpaArquivosDeLogsAntigosDoTalneNo()
         Try
             Dim entries As IEnumerable(Of String)
-            Dim VDirectoryMovePath As String
-            VDirectoryMovePath = System.AppDomain.CurrentDomain.BaseDirectory
-            If VDirectoryMovePath = "" Then
+            Dim VDiretorioDeLogs As String
+            VDiretorioDeLogs = System.AppDomain.CurrentDomain.BaseDirectory
+            If VDiretorioDeLogs = "" Then
                 Exit Sub
             End If
 
-            VDirectoryMovePath = VDirectoryMovePath + "Log\"
+            VDiretorioDeLogs = VDiretorioDeLogs + "Log\"
 
             entries = My.Computer.FileSystem.GetFiles _
-                (VDirectoryMovePath,
+                (VDiretorioDeLogs,
                             FileIO.SearchOption.SearchTopLevelOnly,
                            "*.txt")
 
@@ -152,7 +152,7 @@ Public Class ClasseControleDeLogs
 
     End Sub
 
-    Public Sub PArmazenaLogTabulado(ByVal Tipo As String, ByVal Status As String, ByVal Mensagem As String, Optional ByVal VNomeAquivoDeLogEspecial As String = "")
+    Public Sub PArmazenaLogTabulado(ByVal Tipo As String, ByVal Status As String, ByVal Mensagem As String, Optional ByVal VNomeArquivoDeLogEspecial As String = "")
 
         Dim StrLog As String
 
@@ -168,9 +168,9 @@ Public Class ClasseControleDeLogs
             '' Coloca a mensagem do Log
             StrLog &= Mensagem
             '' Armazena no arquivo de Log
-            FArmazenaLog(StrLog, VNomeAquivoDeLogEspecial)
+            FArmazenaLog(StrLog, VNomeArquivoDeLogEspecial)
         Catch ex As Exception
-            FArmazenaLog("Erro a armazernar o log | Erro: " + ex.Message, VNomeAquivoDeLogEspecial)
+            FArmazenaLog("Erro a armazernar o log | Erro: " + ex.Message, VNomeArquivoDeLogEspecial)
         End Try
 
     End Sub
