@@ -346,14 +346,14 @@ Public Class Atualizacao
     End Function
 
     Private Function FRetornaBinding() As BasicHttpBinding
-        Dim tcp As New BasicHttpBinding()
-        tcp.SendTimeout = New TimeSpan(0, 0, 0, 0, 100000)
-        tcp.OpenTimeout = New TimeSpan(0, 0, 0, 0, 100000)
-        tcp.MaxReceivedMessageSize = 10000
-        tcp.ReaderQuotas.MaxStringContentLength = 10000
-        tcp.ReaderQuotas.MaxDepth = 10000
-        tcp.ReaderQuotas.MaxArrayLength = 10000
-        Return tcp
+        Dim VBinding As New BasicHttpBinding()
+        VBinding.SendTimeout = New TimeSpan(0, 0, 0, 0, 100000)
+        VBinding.OpenTimeout = New TimeSpan(0, 0, 0, 0, 100000)
+        VBinding.MaxReceivedMessageSize = 10000
+        VBinding.ReaderQuotas.MaxStringContentLength = 10000
+        VBinding.ReaderQuotas.MaxDepth = 10000
+        VBinding.ReaderQuotas.MaxArrayLength = 10000
+        Return VBinding
     End Function
 
     Private Function FRealizaDownloadArquivos() As Boolean
@@ -379,7 +379,7 @@ Public Class Atualizacao
         Try
             ObjControleLogs.PArmazenaLogTabulado("Atualização", "INFO", "Baixando arquivo: " & arquivo.SAQ_NOME_ARQUIVO)
 
-            Using VArquivo = New WebClient
+            Using VClienteWeb = New WebClient
 
                 Dim VDirAtualizacao As String = FRetornaDiretorioAtualizacao()
 
@@ -390,7 +390,7 @@ Public Class Atualizacao
                 End If
 
                 Dim VUriArquivoServidor As New Uri(arquivo.SAQ_URL_DOWNLOAD)
-                VArquivo.DownloadFile(VUriArquivoServidor, Path.Combine(VDirAtualizacao, arquivo.SAQ_NOME_ARQUIVO))
+                VClienteWeb.DownloadFile(VUriArquivoServidor, Path.Combine(VDirAtualizacao, arquivo.SAQ_NOME_ARQUIVO))
 
                 ObjControleLogs.PArmazenaLogTabulado("Atualização", "INFO", "Download do arquivo realizado: " & arquivo.SAQ_NOME_ARQUIVO)
 
@@ -413,13 +413,13 @@ Public Class Atualizacao
         For Each ITEM As ASP_AtualizacaoService.Tab_MeldeVik_Servidor_De_Atualizacao_Arquivos In VArquivos
             Try
 
-                Dim VNomeETamanhoArquivoBaixado As String = Path.Combine(VDirAtualizacao, ITEM.SAQ_NOME_ARQUIVO)
+                Dim VCaminhoArquivoBaixado As String = Path.Combine(VDirAtualizacao, ITEM.SAQ_NOME_ARQUIVO)
 
-                If Not File.Exists(VNomeETamanhoArquivoBaixado) Then
+                If Not File.Exists(VCaminhoArquivoBaixado) Then
                     ObjControleLogs.PArmazenaLogTabulado("Atualização", "ERRO", "Arquivo não localizado: " & ITEM.SAQ_NOME_ARQUIVO)
                     Erro = True
                 Else
-                    Dim VDadosArquivoBaixado As New FileInfo(VNomeETamanhoArquivoBaixado)
+                    Dim VDadosArquivoBaixado As New FileInfo(VCaminhoArquivoBaixado)
                     If VDadosArquivoBaixado.Length < ITEM.SAQ_TAMANHO_ARQUIVO Then
                         ObjControleLogs.PArmazenaLogTabulado("Atualização", "ERRO", "Arquivo corrompido: " & ITEM.SAQ_NOME_ARQUIVO)
                         Erro = True
