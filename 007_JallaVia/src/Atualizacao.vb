@@ -341,8 +341,7 @@ Public Class Atualizacao
     End Function
 
     Private Function FRetornaEndPoint() As EndpointAddress
-        Dim VAddress As New EndpointAddress("http://atualizacao.example:8083/produc/Services/AtualizacaoService.svc")
-        Return VAddress
+        Return New EndpointAddress("http://atualizacao.example:8083/produc/Services/AtualizacaoService.svc")
     End Function
 
     Private Function FRetornaBinding() As BasicHttpBinding
