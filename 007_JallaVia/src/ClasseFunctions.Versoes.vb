@@ -4,9 +4,9 @@ Imports System.Reflection
 Partial Public Class ClasseFunctions
 
     Public Function FObterVersaoDeUpdateDoPluginArmazenado() As String
-        Dim arquivoDLL As String = Path.Combine(Path.GetDirectoryName(System.Reflection.Assembly.GetExecutingAssembly.Location), "update", "MeldeVik.exe")
-        If File.Exists(arquivoDLL) Then
-            Return FileVersionInfo.GetVersionInfo(arquivoDLL).FileVersion
+        Dim arquivoExe As String = Path.Combine(Path.GetDirectoryName(System.Reflection.Assembly.GetExecutingAssembly.Location), "update", "MeldeVik.exe")
+        If File.Exists(arquivoExe) Then
+            Return FileVersionInfo.GetVersionInfo(arquivoExe).FileVersion
 
         End If
         Return Nothing
