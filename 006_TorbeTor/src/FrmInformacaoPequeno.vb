@@ -7,7 +7,7 @@ Public Class FrmInformacaoPequeno
     ''' Images load before captions, and an exception from either step skips everything after it, so
     ''' a failed image load leaves every caption at its designer text.
     ''' </summary>
-    Private Sub CarregarInforamcoesIniciais()
+    Private Sub CarregarInformacoesIniciais()
         CarregarImagemBandeira()
         RealizarTraducaoAplicacao()
     End Sub
@@ -51,7 +51,7 @@ Public Class FrmInformacaoPequeno
     Private Sub FrmInformacaoPequeno_Load(sender As Object, e As EventArgs) Handles MyBase.Load
         Cursor.Current = Cursors.WaitCursor
         Try
-            CarregarInforamcoesIniciais()
+            CarregarInformacoesIniciais()
         Catch ex As Exception
             ' The company name fills the format placeholder of the translated title; a title
             ' without one shows no name.

@@ -24,7 +24,7 @@ Public Class FrmInformacoes
     ''' fica mais fácil controlar os métodos que são chamados inicialmente.
     ''' </summary>
     ''' <remarks></remarks>
-    Private Sub CarregarInforamcoesIniciais()
+    Private Sub CarregarInformacoesIniciais()
         ' Translation runs first, so if any text lookup throws, Load's catch skips the dot and
         ' header registration below, and the dots stay undrawn.
         RealizarTraducaoAplicacao()
@@ -203,7 +203,7 @@ Public Class FrmInformacoes
     Private Sub FrmInformacoes_Load(sender As Object, e As EventArgs) Handles MyBase.Load
         Cursor.Current = Cursors.WaitCursor
         Try
-            CarregarInforamcoesIniciais()
+            CarregarInformacoesIniciais()
         Catch exc As Exception
             ' The dialog caption is a format string. Its {0} is filled with the value from
             ' RetornarNomeEmpresa.

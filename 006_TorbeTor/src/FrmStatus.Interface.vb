@@ -120,8 +120,8 @@ Partial Public Class FrmStatus
     Private Function VerificarProcessoAindaExiste() As Boolean
         ' With no host id (0 or less), the host is treated as always alive and only inactivity can
         ' close the window.
-        If _idPRocesso > 0 Then
-            Return Diagnostics.Process.GetProcesses().Any(Function(x) x.Id = _idPRocesso)
+        If _idProcesso > 0 Then
+            Return Diagnostics.Process.GetProcesses().Any(Function(x) x.Id = _idProcesso)
         Else
             Return True
         End If

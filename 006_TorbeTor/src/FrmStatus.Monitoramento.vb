@@ -487,7 +487,7 @@ Partial Public Class FrmStatus
     Private Sub ProcessarConexao()
         ' Each entry holds the time, the latency in ms, and whether the ping succeeded.
         Dim retornoPings As New List(Of Tuple(Of DateTime, Long, Boolean))
-        Dim tempoAguarado As Integer = 60
+        Dim tempoAguardado As Integer = 60
         Dim quantidadeFalhas As Integer = 0
 
         LimparStatusLatencia()

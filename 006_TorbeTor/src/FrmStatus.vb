@@ -26,7 +26,7 @@ Partial Public Class FrmStatus
     Private _tituloJanela As String = "Internet Check"
     Friend Property UrlConexao As String = URL_PADRAO
     Friend Property UrlConexaoSucesso As String
-    Private _idPRocesso As Integer
+    Private _idProcesso As Integer
 
     Private _tempoDecorrido As String
 
@@ -191,9 +191,9 @@ Partial Public Class FrmStatus
         If Not String.IsNullOrWhiteSpace(idProcesso) Then
 
             ' The parsed value is discarded and only used as a check. Non-numeric or out-of-range
-            ' ids leave _idPRocesso at 0.
+            ' ids leave _idProcesso at 0.
             If Integer.TryParse(idProcesso, 0) Then
-                _idPRocesso = CInt(idProcesso)
+                _idProcesso = CInt(idProcesso)
             End If
         End If
     End Sub
@@ -201,7 +201,7 @@ Partial Public Class FrmStatus
     ' Recupera os parametros passados
     Private Function RetornarParametroCommandLine(ByVal parametro As String) As String
 
-        Dim returno As String
+        Dim retorno As String
 
         ' Works on a copy because element 0 is overwritten below.
         Dim argumentos = DirectCast(Environment.GetCommandLineArgs.Clone, String())
@@ -210,7 +210,7 @@ Partial Public Class FrmStatus
 
         ' Only the executable path is present, so no parameter can be found.
         If argumentos.Count <= 1 Then
-            returno = String.Empty
+            retorno = String.Empty
         Else
 
             ' Blanks the executable path so it can never match a "name:" prefix. The remaining
@@ -226,15 +226,15 @@ Partial Public Class FrmStatus
             Dim parametroEncontrado = stringGeral.Split("|"c).ToList.FirstOrDefault(Function(x) x.StartsWith(parametro & ":"))
 
             If String.IsNullOrWhiteSpace(parametroEncontrado) Then
-                returno = String.Empty
+                retorno = String.Empty
             Else
                 ' Replace removes every occurrence of the prefix, not only the leading one, so
                 ' "host:registro.br" yields "registro.br".
-                returno = parametroEncontrado.Replace(parametro & ":", "").Trim
+                retorno = parametroEncontrado.Replace(parametro & ":", "").Trim
             End If
         End If
 
-        Return returno
+        Return retorno
     End Function
 
 #End Region

@@ -70,15 +70,15 @@ Friend Class LogInformacoes
     Private Sub EnviarLog(ByVal mensagem As String)
 
         ' Messages taken from the queue stay here until a pass writes them.
-        Dim mensagems As New List(Of String)
+        Dim mensagens As New List(Of String)
         While Not _cancelar
             Try
 
-                mensagems.AddRange(RetornarMensagens())
+                mensagens.AddRange(RetornarMensagens())
                 Using arquivo As StreamWriter = New StreamWriter(ArquivoLog, True)
-                    mensagems.ForEach(Sub(x) arquivo.WriteLine(x))
+                    mensagens.ForEach(Sub(x) arquivo.WriteLine(x))
                 End Using
-                mensagems.Clear()
+                mensagens.Clear()
 
                 Thread.Sleep(1000)
             Catch ex As Exception
