@@ -195,7 +195,6 @@ Partial Public Class FrmStatus
 
     Function FObterVersaoVirtualPrinterInstalada() As String
         Dim pathVirtualPrinter As String = ""
-        Dim versao As String
 
         Try
             ' The paths are tried in order and the first one that exists wins. Nothing is returned
@@ -209,8 +208,7 @@ Partial Public Class FrmStatus
             End If
 
             If Not String.IsNullOrEmpty(pathVirtualPrinter) Then
-                versao = Diagnostics.FileVersionInfo.GetVersionInfo(pathVirtualPrinter).FileVersion
-                Return versao
+                Return Diagnostics.FileVersionInfo.GetVersionInfo(pathVirtualPrinter).FileVersion
             Else
                 Return Nothing
             End If

@@ -406,27 +406,15 @@ Partial Public Class FrmStatus
     End Function
 
     Private Function ConverterBytesToKilobytes(ByVal bytes As Long) As Double
-        Dim Kilobytes As Double
-
-        Kilobytes = (bytes / 1024)
-
-        Return Kilobytes
+        Return bytes / 1024
     End Function
 
     Private Function ConverterBytesToMegabytes(ByVal bytes As Long) As Double
-        Dim Megabytes As Double
-
-        Megabytes = (bytes / 1024) / 1024
-
-        Return Megabytes
+        Return (bytes / 1024) / 1024
     End Function
 
     Private Function ConverterBytesToGigabytes(ByVal bytes As Long) As Double
-        Dim Gigabytes As Double
-
-        Gigabytes = ((bytes / 1024) / 1024) / 1024
-
-        Return Gigabytes
+        Return ((bytes / 1024) / 1024) / 1024
     End Function
 
     ''' <summary>
