@@ -476,7 +476,7 @@ Partial Public Class FrmStatus
         ' Detecta tons de azul ou verde (estado Ativo/Bom)
         If (Corbase.R <= 50 AndAlso Corbase.G >= 120 AndAlso Corbase.B >= 200) OrElse
            (Corbase.R >= 90 AndAlso Corbase.R <= 110 AndAlso Corbase.G >= 140 AndAlso Corbase.G <= 165 AndAlso Corbase.B >= 25 AndAlso Corbase.B <= 45) Then
-            Ccor = Color.FromArgb(99, 153, 34)
+            Ccor = CorUiBomAccent
         Else
             Ccor = Corbase
         End If
