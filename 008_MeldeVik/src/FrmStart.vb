@@ -547,7 +547,7 @@ Public Class FrmStart
         End Try
     End Sub
 
-    Public Function FIniciaAplicativoWindows(EnderecoAplicativo As String, Parametros As String, Optional ByRef VRetornoIdProcesso As Integer = 0, Optional VDiretorioArquivo As String = "", Optional VChamdaSilenciosa As Boolean = False) As Boolean
+    Public Function FIniciaAplicativoWindows(EnderecoAplicativo As String, Parametros As String, Optional ByRef VRetornoIdProcesso As Integer = 0, Optional VDiretorioArquivo As String = "", Optional VChamadaSilenciosa As Boolean = False) As Boolean
         If EnderecoAplicativo = "" Then Return False
         Try
             Dim provider As New Process()
@@ -558,7 +558,7 @@ Public Class FrmStart
                 'Pasta do executável na abertura do processo
                 provider.StartInfo.WorkingDirectory = FRetornaSomenteEnderecoDoArquivo(EnderecoAplicativo)
             End If
-            If VChamdaSilenciosa Then
+            If VChamadaSilenciosa Then
                 provider.StartInfo.WindowStyle = ProcessWindowStyle.Hidden
             End If
             provider.StartInfo.FileName = EnderecoAplicativo
@@ -1085,7 +1085,7 @@ Public Class FrmStart
 
     Private Function FMontaParametrosRecebidos(VMensagem As String)
         Dim VMensagemRetorno As String = ""
-        Dim VMensagenParametrosSeparados As String() = VMensagem.Split("&")
+        Dim VMensagemParametrosSeparados As String() = VMensagem.Split("&")
         Dim i As Integer = 0
         If Not VUtilizarObrigatoriamenteMetodoPadraoDePassagemDeSenhaGGNosArgumentos Then
             'Verificação para não utilizar senha automatica GG nos parametros
@@ -1095,19 +1095,19 @@ Public Class FrmStart
         Else
             VNaoEnviarSenhaAutenticacaoViaParametro = False
         End If
-        While i < VMensagenParametrosSeparados.Length
-            Dim VParametroDefinido As String() = (VMensagenParametrosSeparados(i) & "=").Split("=") 'Parte sem "=" (CON:"GOGLOBAL") fica sem valor
+        While i < VMensagemParametrosSeparados.Length
+            Dim VParametroDefinido As String() = (VMensagemParametrosSeparados(i) & "=").Split("=") 'Parte sem "=" (CON:"GOGLOBAL") fica sem valor
             If VParametroDefinido(0) = "h" Or VParametroDefinido(0) = "host" Then
                 VEnderecoDestinoAnaliseConectividade = VParametroDefinido(1)
                 ObjControleLogs.PArmazenaLogTabulado("Plugin", "INFO", "Host localizado: " & VEnderecoDestinoAnaliseConectividade)
             End If
-            VMensagemRetorno &= FConveteParametroFormatacaoGG(VParametroDefinido(0), VParametroDefinido(1))
+            VMensagemRetorno &= FConverteParametroFormatacaoGG(VParametroDefinido(0), VParametroDefinido(1))
             i += 1
         End While
         Return VMensagemRetorno & " "
     End Function
 
-    Private Function FConveteParametroFormatacaoGG(param As String, VValor As String) As String
+    Private Function FConverteParametroFormatacaoGG(param As String, VValor As String) As String
         Dim s As String = ""
 
         If VValor <> "" Then
@@ -1347,7 +1347,7 @@ PreencherSenha:
     Private Sub PCriaChamaConexaoRemoteDesktop()
         Try
             If FVerificaParametrosRDPValidos(VEnderecoConexaoRDP, VUsuarioConexaoRDP, VSenhaDescriptografada) Then
-                If Not FIniciaAplicativoWindows("c:\Windows\System32\mstsc.exe", VParamentoInicializacaoRDP, 0) Then
+                If Not FIniciaAplicativoWindows("c:\Windows\System32\mstsc.exe", VParametroInicializacaoRDP, 0) Then
                     MsgBox("Ocorreu um erro na chamada de conexão do RDP." & vbNewLine & "Erro: " & VUltimaMensagemDeErro, MsgBoxStyle.Critical)
                 End If
             Else
@@ -1360,37 +1360,37 @@ PreencherSenha:
     End Sub
 
     Private Sub PCarregaInformacoesParaChamadaRemoteDesktop(VMensagem As String)
-        Dim VMensagenParametrosSeparados As String() = VMensagem.Split("&")
+        Dim VMensagemParametrosSeparados As String() = VMensagem.Split("&")
         Dim s As String = ""
         Dim i As Integer = 0
         Try
-            While i < VMensagenParametrosSeparados.Length
-                VMensagenParametrosSeparados(i) = VMensagenParametrosSeparados(i).Replace("/%12/", "&")
+            While i < VMensagemParametrosSeparados.Length
+                VMensagemParametrosSeparados(i) = VMensagemParametrosSeparados(i).Replace("/%12/", "&")
 
-                s = FDesmontaPropriedadeParametros("HOST", VMensagenParametrosSeparados(i))
+                s = FDesmontaPropriedadeParametros("HOST", VMensagemParametrosSeparados(i))
                 If s <> "" Then
                     VEnderecoConexaoRDP = s
-                    VParamentoInicializacaoRDP &= " /v:" & s
+                    VParametroInicializacaoRDP &= " /v:" & s
                     VEnderecoDestinoAnaliseConectividade = s
                     ObjControleLogs.PArmazenaLogTabulado("Plugin", "INFO", "Host localizado: " & VEnderecoDestinoAnaliseConectividade)
                     i += 1
                 Else
-                    s = FDesmontaPropriedadeParametros("PORT", VMensagenParametrosSeparados(i))
+                    s = FDesmontaPropriedadeParametros("PORT", VMensagemParametrosSeparados(i))
                     If s <> "" Then
                         VPortaConexaoRDP = s
-                        VParamentoInicializacaoRDP &= ":" & s
+                        VParametroInicializacaoRDP &= ":" & s
                         i += 1
                     Else
-                        s = FDesmontaPropriedadeParametros("USER", VMensagenParametrosSeparados(i))
+                        s = FDesmontaPropriedadeParametros("USER", VMensagemParametrosSeparados(i))
                         If s <> "" Then
                             VUsuarioConexaoRDP = HttpUtility.UrlDecode(s)
                             i += 1
-                        ElseIf InStr(VMensagenParametrosSeparados(i), "PW", CompareMethod.Binary) <> 0 Then
+                        ElseIf InStr(VMensagemParametrosSeparados(i), "PW", CompareMethod.Binary) <> 0 Then
                             VSenhaUsuarioConexaoRDP = VSenhaDescriptografada
                             i += 1
                         Else
-                            If VMensagenParametrosSeparados(i).ToUpper <> "CON:""REMOTEDESKTOP""" And VMensagenParametrosSeparados(i) <> "" And VMensagenParametrosSeparados(i) <> "Ë" Then
-                                VParamentoInicializacaoRDP &= " " & VMensagenParametrosSeparados(i)
+                            If VMensagemParametrosSeparados(i).ToUpper <> "CON:""REMOTEDESKTOP""" And VMensagemParametrosSeparados(i) <> "" And VMensagemParametrosSeparados(i) <> "Ë" Then
+                                VParametroInicializacaoRDP &= " " & VMensagemParametrosSeparados(i)
                             End If
                             i += 1
                         End If
@@ -1400,7 +1400,7 @@ PreencherSenha:
             End While
 
             If FCarregaConfiguracaoArquivo("UtilizarTodosOsMonitores") = "1" Then
-                VParamentoInicializacaoRDP &= " /multimon"
+                VParametroInicializacaoRDP &= " /multimon"
             End If
         Catch ex As Exception
             ObjControleLogs.PArmazenaLogTabulado("Plugin", "ERRO", "Erro no PCarregaInformacoesParaChamadaRemoteDesktop: " & ex.Message)
@@ -1583,14 +1583,14 @@ PreencherSenha:
     End Sub
 
     Private Sub PCarregaInformacoesParaChamadaRemoteApp(VMensagem As String)
-        Dim VMensagenParametrosSeparados As String() = VMensagem.Split("&")
+        Dim VMensagemParametrosSeparados As String() = VMensagem.Split("&")
         Dim s As String = ""
         Dim i As Integer = 0
         Try
-            While i < VMensagenParametrosSeparados.Length
-                VMensagenParametrosSeparados(i) = VMensagenParametrosSeparados(i).Replace("/%12/", "&")
+            While i < VMensagemParametrosSeparados.Length
+                VMensagemParametrosSeparados(i) = VMensagemParametrosSeparados(i).Replace("/%12/", "&")
 
-                s = FDesmontaPropriedadeParametros("HOST", VMensagenParametrosSeparados(i))
+                s = FDesmontaPropriedadeParametros("HOST", VMensagemParametrosSeparados(i))
                 If s <> "" Then
                     If VConteudoArquivoAberturaRDP <> "" Then VConteudoArquivoAberturaRDP &= vbNewLine
                     VConteudoArquivoAberturaRDP &= "full address:s:" & s
@@ -1599,17 +1599,17 @@ PreencherSenha:
                     ObjControleLogs.PArmazenaLogTabulado("Plugin", "INFO", "Host localizado: " & VEnderecoDestinoAnaliseConectividade)
                     i += 1
                 Else
-                    s = FDesmontaPropriedadeParametros("USER", VMensagenParametrosSeparados(i))
+                    s = FDesmontaPropriedadeParametros("USER", VMensagemParametrosSeparados(i))
                     If s <> "" Then
                         VUsuarioConexaoRDP = HttpUtility.UrlDecode(s)
                         i += 1
-                    ElseIf InStr(VMensagenParametrosSeparados(i), "PW", CompareMethod.Binary) <> 0 Then
+                    ElseIf InStr(VMensagemParametrosSeparados(i), "PW", CompareMethod.Binary) <> 0 Then
                         VSenhaUsuarioConexaoRDP = VSenhaDescriptografada
                         i += 1
                     Else
-                        If VMensagenParametrosSeparados(i).ToUpper <> "CON:""REMOTEAPP""" And VMensagenParametrosSeparados(i) <> "" And VMensagenParametrosSeparados(i) <> "Ë" Then
+                        If VMensagemParametrosSeparados(i).ToUpper <> "CON:""REMOTEAPP""" And VMensagemParametrosSeparados(i) <> "" And VMensagemParametrosSeparados(i) <> "Ë" Then
                             If VConteudoArquivoAberturaRDP <> "" Then VConteudoArquivoAberturaRDP &= vbNewLine
-                            VConteudoArquivoAberturaRDP &= VMensagenParametrosSeparados(i)
+                            VConteudoArquivoAberturaRDP &= VMensagemParametrosSeparados(i)
                         End If
                         i += 1
 
@@ -1795,11 +1795,11 @@ PreencherSenha:
     End Sub
 
     Private Sub CarregaDadosDeAplicativosConexaoRDP(VMensagem As String)
-        Dim VMensagenParametrosSeparados As String() = VMensagem.Split("&")
+        Dim VMensagemParametrosSeparados As String() = VMensagem.Split("&")
         Dim i, s
-        While i < VMensagenParametrosSeparados.Length
-            VMensagenParametrosSeparados(i) = VMensagenParametrosSeparados(i).Replace("/%12/", "&")
-            s = FDesmontaPropriedadeParametros("APPLICATIONS", VMensagenParametrosSeparados(i))
+        While i < VMensagemParametrosSeparados.Length
+            VMensagemParametrosSeparados(i) = VMensagemParametrosSeparados(i).Replace("/%12/", "&")
+            s = FDesmontaPropriedadeParametros("APPLICATIONS", VMensagemParametrosSeparados(i))
             If s <> "" Then
                 VConteudoAplicativosConexaoRDP = HttpUtility.UrlDecode(s)
                 i += 1
@@ -1896,24 +1896,24 @@ PreencherSenha:
         End If
     End Sub
 
-    Private Sub PSubstituiPropriedadePadraoDefinidaMontagemArquivoRDP(ByRef VVetor As String(), VConteudoPropridade As String)
+    Private Sub PSubstituiPropriedadePadraoDefinidaMontagemArquivoRDP(ByRef VVetor As String(), VConteudoPropriedade As String)
         Dim VSegundoPonto As Integer
-        Dim VNomePropridade As String = ""
+        Dim VNomePropriedade As String = ""
         Dim VLimite As Integer = 0
-        If VConteudoPropridade <> "" Then
+        If VConteudoPropriedade <> "" Then
             Try
                 While VLimite <= 70
-                    VSegundoPonto = InStr(VConteudoPropridade, ":", CompareMethod.Binary)
+                    VSegundoPonto = InStr(VConteudoPropriedade, ":", CompareMethod.Binary)
                     If VSegundoPonto > 0 Then
-                        VNomePropridade = Mid(VConteudoPropridade, 1, VSegundoPonto)
-                        If InStr(VVetor(VLimite), VNomePropridade, CompareMethod.Binary) > 0 Then
-                            VVetor(VLimite) = VConteudoPropridade
+                        VNomePropriedade = Mid(VConteudoPropriedade, 1, VSegundoPonto)
+                        If InStr(VVetor(VLimite), VNomePropriedade, CompareMethod.Binary) > 0 Then
+                            VVetor(VLimite) = VConteudoPropriedade
                             Exit Sub
                         End If
                     End If
                     VLimite += 1
                 End While
-                PAdicionaConfiguracaoPadraoMontagemArquivoRDP(VVetor, VConteudoPropridade)
+                PAdicionaConfiguracaoPadraoMontagemArquivoRDP(VVetor, VConteudoPropriedade)
 
             Catch ex As Exception
                 ObjControleLogs.PArmazenaLogTabulado("Plugin", "ERRO", "Erro no PSubstituiPropriedadePadraoDefinidaMontagemArquivoRDP: " & ex.Message)
@@ -1937,7 +1937,7 @@ PreencherSenha:
     End Function
 
     Private Function PCarregaInformacoesParaChamadaRemoteAppTSPlus(VMensagem As String, NomeChamadaConexao As String) As Boolean
-        Dim VMensagenParametrosSeparados As String() = VMensagem.Split("&")
+        Dim VMensagemParametrosSeparados As String() = VMensagem.Split("&")
         Dim VVetorArquivoRDP(70) As String
         Dim VTextoArquivoRDP As String = ""
         Dim s As String = ""
@@ -2025,10 +2025,10 @@ PreencherSenha:
             PAdicionaConfiguracaoPadraoMontagemArquivoRDP(VVetorArquivoRDP, "gatewayprofileusagemethod:i:0")
             PAdicionaConfiguracaoPadraoMontagemArquivoRDP(VVetorArquivoRDP, "use redirection server name:i:0")
 
-            While i < VMensagenParametrosSeparados.Length
-                VMensagenParametrosSeparados(i) = VMensagenParametrosSeparados(i).Replace("/%12/", "&")
+            While i < VMensagemParametrosSeparados.Length
+                VMensagemParametrosSeparados(i) = VMensagemParametrosSeparados(i).Replace("/%12/", "&")
 
-                s = FDesmontaPropriedadeParametros("HOST", VMensagenParametrosSeparados(i))
+                s = FDesmontaPropriedadeParametros("HOST", VMensagemParametrosSeparados(i))
 
 
                 If s <> "" Then
@@ -2039,23 +2039,23 @@ PreencherSenha:
                     ObjControleLogs.PArmazenaLogTabulado("Plugin", "INFO", "Host localizado: " & VEnderecoDestinoAnaliseConectividade)
                     i += 1
                 Else
-                    s = FDesmontaPropriedadeParametros("USER", VMensagenParametrosSeparados(i))
+                    s = FDesmontaPropriedadeParametros("USER", VMensagemParametrosSeparados(i))
                     If s <> "" Then
                         VUsuarioConexaoRDP = HttpUtility.UrlDecode(s)
                         i += 1
                         PAdicionaConfiguracaoPadraoMontagemArquivoRDP(VVetorArquivoRDP, "username:s:" & VUsuarioConexaoRDP)
-                    ElseIf InStr(VMensagenParametrosSeparados(i), "PW:", CompareMethod.Binary) <> 0 Then
+                    ElseIf InStr(VMensagemParametrosSeparados(i), "PW:", CompareMethod.Binary) <> 0 Then
                         VSenhaUsuarioConexaoRDP = VSenhaDescriptografada
                         i += 1
                         PAdicionaConfiguracaoPadraoMontagemArquivoRDP(VVetorArquivoRDP, "password 51:b:" & FGeraHashSenhasRemoteDesktop(VSenhaUsuarioConexaoRDP))
                     Else
-                        s = FDesmontaPropriedadeParametros("APPLICATIONS", VMensagenParametrosSeparados(i))
+                        s = FDesmontaPropriedadeParametros("APPLICATIONS", VMensagemParametrosSeparados(i))
                         If s <> "" Then
                             VConteudoAplicativosConexaoRDP = HttpUtility.UrlDecode(s)
                             i += 1
                         Else
-                            If VMensagenParametrosSeparados(i).ToUpper <> "CON:""" & NomeChamadaConexao & """" And VMensagenParametrosSeparados(i) <> "" And VMensagenParametrosSeparados(i) <> "Ë" Then
-                                PSubstituiPropriedadePadraoDefinidaMontagemArquivoRDP(VVetorArquivoRDP, VMensagenParametrosSeparados(i))
+                            If VMensagemParametrosSeparados(i).ToUpper <> "CON:""" & NomeChamadaConexao & """" And VMensagemParametrosSeparados(i) <> "" And VMensagemParametrosSeparados(i) <> "Ë" Then
+                                PSubstituiPropriedadePadraoDefinidaMontagemArquivoRDP(VVetorArquivoRDP, VMensagemParametrosSeparados(i))
                             End If
                             i += 1
                         End If

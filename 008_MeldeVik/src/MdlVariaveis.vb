@@ -40,7 +40,7 @@ Public Module MdlVariaveis
     Public VPortaConexaoRDP As String = ""
     Public VUsuarioConexaoRDP As String = ""
     Public VSenhaUsuarioConexaoRDP As String = ""
-    Public VParamentoInicializacaoRDP As String = ""
+    Public VParametroInicializacaoRDP As String = ""
     Public VConteudoArquivoAberturaRDP As String = ""
     Public VConteudoAplicativosConexaoRDP As String = ""
     Public VEnderecoArquivoChamadaRDP As String = ""
