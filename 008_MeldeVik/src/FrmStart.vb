@@ -294,9 +294,9 @@ Public Class FrmStart
                 Dim bytes(3) As Byte
                 Dim sinput As IO.Stream = Console.OpenStandardInput
                 sinput.Read(bytes, 0, 4)
-                Dim length__2 = BitConverter.ToInt32(bytes, 0)
+                Dim length = BitConverter.ToInt32(bytes, 0)
 
-                For i As Integer = 0 To length__2 - 1
+                For i As Integer = 0 To length - 1
                     stringData &= ChrW(sinput.ReadByte())
                 Next
                 If String.IsNullOrWhiteSpace(stringData) Then
@@ -353,11 +353,11 @@ Public Class FrmStart
             Dim VBytesMensagem As Byte() = System.Text.Encoding.UTF8.GetBytes(testMessage)
 
             'Abrir a saída padrão.
-            Dim stdout__3 = Console.OpenStandardOutput()
+            Dim stdout = Console.OpenStandardOutput()
 
             'Escrever a mensagem anterior como um objeto JSON (em STDOUT), após seu tamanho em bytes (4 bytes).
-            stdout__3.Write(BitConverter.GetBytes(VBytesMensagem.Length), 0, 4)
-            stdout__3.Write(VBytesMensagem, 0, VBytesMensagem.Length)
+            stdout.Write(BitConverter.GetBytes(VBytesMensagem.Length), 0, 4)
+            stdout.Write(VBytesMensagem, 0, VBytesMensagem.Length)
 
         Catch ex As Exception
             MsgBox("Ocorreu um problema no plugin Talneno." & vbNewLine & vbNewLine &
