@@ -349,7 +349,7 @@ Public Class FrmStart
     Private Sub PEnviaMensagemAplicativoChrome(stringData As String)
         Try
             'Construir Teste de Resposta.
-            Dim testMessage = Convert.ToString("{""text"": ") & New Web.Script.Serialization.JavaScriptSerializer().Serialize(stringData) & "}"
+            Dim testMessage = "{""text"": " & New Web.Script.Serialization.JavaScriptSerializer().Serialize(stringData) & "}"
             Dim VBytesMensagem As Byte() = System.Text.Encoding.UTF8.GetBytes(testMessage)
 
             'Abrir a saída padrão.
