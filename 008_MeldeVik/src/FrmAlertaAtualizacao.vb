@@ -149,7 +149,7 @@ Public Class FrmAlertaAtualizacao
 
 
 #Region "Eventos"
-    Private Sub FrmAtualizacao_Load(sender As Object, e As EventArgs) Handles Me.Load
+    Private Sub FrmAlertaAtualizacao_Load(sender As Object, e As EventArgs) Handles Me.Load
         Cursor.Current = Cursors.WaitCursor
         Try
             PIniciaTela()

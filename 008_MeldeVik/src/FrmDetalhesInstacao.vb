@@ -30,7 +30,7 @@ Public Class FrmDetalhesInstacao
         CarregarGridDispositivos()
     End Sub
 
-    Private Sub FrmProblemasInstalacao_Load(sender As Object, e As EventArgs) Handles MyBase.Load
+    Private Sub FrmDetalhesInstacao_Load(sender As Object, e As EventArgs) Handles MyBase.Load
         PCarregaInformacoesInstalacao()
         PAplicaConfiguracoesDeLinguas()
         PCustomizaNomesEImagens(Me, Nothing)

@@ -45,7 +45,7 @@ Public Class FrmProblemasInstalacao
     End Sub
 
 
-    Private Sub FrmDetalhesInstalacao_FormClosed(sender As Object, e As FormClosedEventArgs) Handles Me.FormClosed
+    Private Sub FrmProblemasInstalacao_FormClosed(sender As Object, e As FormClosedEventArgs) Handles Me.FormClosed
 
         ' Closing this window ends the whole application, not just this form.
         Application.Exit()
