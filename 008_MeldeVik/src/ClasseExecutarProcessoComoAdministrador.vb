@@ -12,7 +12,7 @@ Public Class ClasseExecutarProcessoComoAdministrador
         Return ObjFunctions.FVerificaAcessoAdministrador()
     End Function
 
-    Public Function FColocaChamadaBotaoComoAdmnistrador(ByVal VBotao As Button) As Boolean
+    Public Function FColocaChamadaBotaoComoAdministrador(ByVal VBotao As Button) As Boolean
         '-----------------------------------------------------------
         'OBJETIVO: COLOCA O ESCUDO DO UAC NO BOTAO (ACAO COMO ADMINISTRADOR)
         '-----------------------------------------------------------

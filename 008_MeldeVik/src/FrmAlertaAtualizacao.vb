@@ -14,7 +14,7 @@ Public Class FrmAlertaAtualizacao
 
     Private Sub PIniciaTela()
         PCarregaIdiomaMensagens()
-        PCarregaCostumizacaoTela()
+        PCarregaCustomizacaoTela()
         ' Fill the label before the timer starts, so the designer text never shows.
         MostraMensagemTempoRestante()
         TmrAtualizacao.Enabled = True
@@ -79,7 +79,7 @@ Public Class FrmAlertaAtualizacao
         End Select
     End Sub
 
-    Private Sub PCarregaCostumizacaoTela()
+    Private Sub PCarregaCustomizacaoTela()
         PCustomizaNomesEImagens(Me, PicIcone)
     End Sub
 

@@ -553,7 +553,7 @@ Public Class FrmDirectConnection
         End If
     End Sub
 
-    Private Sub PPescondeJanelaRemoteApp()
+    Private Sub PEscondeJanelaRemoteApp()
         Dim VLocalJanelaRemoteApp As IntPtr = FindWindow("TscShellContainerClass", "RemoteApp")
         If VLocalJanelaRemoteApp <> IntPtr.Zero Then
             PEscondeJanela(VLocalJanelaRemoteApp)
@@ -720,11 +720,11 @@ Public Class FrmDirectConnection
 
     Private Sub PEncerraProcessoConnectionStatusEmAberto()
         Try
-            Dim VListaDeProceossos As List(Of Process) = Process.GetProcesses().Where(Function(x)
+            Dim VListaDeProcessos As List(Of Process) = Process.GetProcesses().Where(Function(x)
                                                                                           Return x.ProcessName = "TorbeTor"
                                                                                       End Function).ToList
 
-            VListaDeProceossos.ForEach(Sub(x)
+            VListaDeProcessos.ForEach(Sub(x)
                                            If x.HasExited = False Then
                                                x.Kill()
                                            End If

@@ -16,7 +16,7 @@ Public Class FrmLogarComContaDeAdministrador
         '-----------------------------------------------------
         ' The language sets the button text first, so the shield's padding below is kept.
         Call PAplicaConfiguracoesDeLinguas()
-        Call PColocaPermissoesDeAdministadorBotaoDeChamada()
+        Call PColocaPermissoesDeAdministradorBotaoDeChamada()
         Call MdlFunctions.PCustomizaNomesEImagens(Me, PicIcone)
     End Sub
 
@@ -145,12 +145,12 @@ Public Class FrmLogarComContaDeAdministrador
         Return secureString
     End Function
 
-    Private Sub PColocaPermissoesDeAdministadorBotaoDeChamada()
+    Private Sub PColocaPermissoesDeAdministradorBotaoDeChamada()
         '-----------------------------------------------------------
         'OBJETIVO: ADICIONA PERMISSOES DE ADMINISTRADOR PARA O BOTAO
         '-----------------------------------------------------------
         If ObjClasseExecutaComoAdministrador.FVerificaUsuarioEAdministrador = False Then
-            If ObjClasseExecutaComoAdministrador.FColocaChamadaBotaoComoAdmnistrador(Me.BtnAtivarPlugin) Then
+            If ObjClasseExecutaComoAdministrador.FColocaChamadaBotaoComoAdministrador(Me.BtnAtivarPlugin) Then
                 Me.BtnAtivarPlugin.Text = "  " & Me.BtnAtivarPlugin.Text
             End If
         End If

@@ -36,7 +36,7 @@ Partial Class FrmVerificarAtualizacoes
         Me.LblAtualizacaoStatus = New System.Windows.Forms.Label()
         Me.Label2 = New System.Windows.Forms.Label()
         Me.PictureBox1 = New System.Windows.Forms.PictureBox()
-        Me.TmrIncio = New System.Windows.Forms.Timer(Me.components)
+        Me.TmrInicio = New System.Windows.Forms.Timer(Me.components)
         Me.PnlErro = New System.Windows.Forms.Panel()
         Me.BtnErroConcluir = New System.Windows.Forms.Button()
         Me.Label1 = New System.Windows.Forms.Label()
@@ -209,9 +209,9 @@ Partial Class FrmVerificarAtualizacoes
         Me.PictureBox1.TabIndex = 0
         Me.PictureBox1.TabStop = False
         '
-        'TmrIncio
+        'TmrInicio
         '
-        Me.TmrIncio.Interval = 1000
+        Me.TmrInicio.Interval = 1000
         '
         'PnlErro
         '
@@ -422,7 +422,7 @@ Partial Class FrmVerificarAtualizacoes
     Friend WithEvents Label2 As System.Windows.Forms.Label
     Friend WithEvents PictureBox1 As System.Windows.Forms.PictureBox
     Friend WithEvents PrgAtualizacao As ProgressBar
-    Friend WithEvents TmrIncio As Timer
+    Friend WithEvents TmrInicio As Timer
     Friend WithEvents PnlErro As Panel
     Friend WithEvents BtnErroConcluir As Button
     Friend WithEvents Label1 As Label

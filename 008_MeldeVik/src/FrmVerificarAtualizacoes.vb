@@ -14,13 +14,13 @@ Public Class FrmVerificarAtualizacoes
 
     Private Sub PIniciaTela()
         PCarregaIdiomaMensagens()
-        PCarregaCostumizacaoTela()
+        PCarregaCustomizacaoTela()
         PMostraPainel(TipoPainel.Atualizacao)
         ' The first check runs on the timer tick (Interval 1000), after Load has returned and the
         ' form is displayed.
-        TmrIncio.Enabled = True
+        TmrInicio.Enabled = True
     End Sub
-    Private Sub PCarregaCostumizacaoTela()
+    Private Sub PCarregaCustomizacaoTela()
         PCustomizaNomesEImagens(Me, Nothing)
     End Sub
     Private Sub PCarregaIdiomaMensagens()
@@ -74,7 +74,7 @@ Public Class FrmVerificarAtualizacoes
     Private Sub PVerificaAtualizacoesDisponiveis(Optional tokenUpdate As String = Nothing)
         ' Stops the one-second start timer first, so a later tick cannot launch a second server
         ' check. This applies to both the automatic start and the token path.
-        TmrIncio.Enabled = False
+        TmrInicio.Enabled = False
         ObjAtualizacao.PPRealizaProcedimentoAtualizacaoServidorAsync(True, tokenUpdate)
     End Sub
 
@@ -179,7 +179,7 @@ Public Class FrmVerificarAtualizacoes
         Cursor.Current = Cursors.Default
     End Sub
 
-    Private Sub TmrIncio_Tick(sender As Object, e As EventArgs) Handles TmrIncio.Tick
+    Private Sub TmrInicio_Tick(sender As Object, e As EventArgs) Handles TmrInicio.Tick
         Cursor.Current = Cursors.WaitCursor
         Try
             PVerificaAtualizacoesDisponiveis()
