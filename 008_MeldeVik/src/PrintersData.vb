@@ -8,7 +8,7 @@ Public Class PrintersData
     Private Declare Auto Function EnumPrinterDrivers Lib "winspool.drv" (ByVal pName As String, ByVal pEnvironment As String,
                                                                              ByVal level As UInt32, ByVal pDriverInfo As IntPtr,
                                                                              ByVal cdBuf As UInt32, ByRef pcbNeeded As UInt32, 'mark as ByRef
-                                                                             ByRef pcRetruned As UInt32) As Integer
+                                                                             ByRef pcReturned As UInt32) As Integer
 
 #End Region
 #Region "Props"
@@ -75,11 +75,11 @@ Public Class PrintersData
             For index As UInt32 = 0 To pcReturned - 1
                 ' The strings are copied into managed memory here, so they stay valid after the
                 ' buffer is freed.
-                Dim PinterDrive As DRIVER_INFO_2 = CType(Marshal.PtrToStructure(currentAddr, printerInfoType), DRIVER_INFO_2)
+                Dim PrinterDriver As DRIVER_INFO_2 = CType(Marshal.PtrToStructure(currentAddr, printerInfoType), DRIVER_INFO_2)
 
                 currentAddr += structSize
 
-                drivers.Add(PinterDrive)
+                drivers.Add(PrinterDriver)
 
             Next
         Finally
