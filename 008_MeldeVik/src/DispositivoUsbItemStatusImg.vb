@@ -1,5 +1,3 @@
-Imports MeldeVik.StatusDispositivoUsb.DispositivoUsb
-
 Public Class DispositivoUsbItemStatusImg
 #Region "Props"
 
